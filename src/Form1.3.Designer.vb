@@ -1,0 +1,49 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents ToolStripButtonHelp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemLargeIcon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSmallIcon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDetail As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemSortColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItemReload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemTitle As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemPath As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemExtension As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateRegist As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateAccess As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRunCount As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripDropDownButton1 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripMenuItemLargeIcon2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSmallIcon2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemList2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDetail2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemTitle2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemName2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemPath2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemExtension2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateRegist2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateAccess2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemRunCount2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImageList2 As System.Windows.Forms.ImageList
+    Friend WithEvents ToolStripMenuItemStatusStrip As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSize As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateUpdate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemSize2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDateUpdate2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+End Class
