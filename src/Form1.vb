@@ -8,7 +8,7 @@ Partial Public Class Form1
     ''' </summary>
     Private ListViewVirtualItemList As List(Of ListViewVirtualItem)
     Private ListViewVirtualItemSorter As ListViewVirtualItemComparer
-    Private mIniFileHandler As IniFileHandler
+    Private iniFileHandler As IniFileHandler
     Private mcms1 As System.Windows.Forms.ContextMenuStrip
     Private blnErrorFlag As Boolean
     Private mblnInitializeFlag As Boolean

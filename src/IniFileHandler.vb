@@ -2,35 +2,13 @@ Imports System.Text
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Reads and writes one INI file through the kernel32 profile API. The constructor creates the
+''' Reads and writes one INI file through the profile API (the module ProfileApi). The constructor creates the
 ''' file if it does not exist yet.
 ''' </summary>
 Public Class IniFileHandler
 
     Private Const BUFF_LEN As Integer = 256
     Private mstrIniFileName As String
-
-    Declare Auto Function GetPrivateProfileInt Lib "kernel32.dll" Alias "GetPrivateProfileInt" ( _
-                                          ByVal lpAppName As String, _
-                                          ByVal lpKeyName As String, _
-                                          ByVal nDefault As Integer, _
-                                          ByVal lpFileName As String) As Integer
-    Declare Auto Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileString" ( _
-                                               ByVal lpAppName As String, _
-                                               ByVal lpKeyName As String, _
-                                               ByVal lpDefault As String, _
-                                               ByVal lpReturnedString As StringBuilder, _
-                                               ByVal nSize As Integer, _
-                                               ByVal lpFileName As String) As Integer
-
-    ''' <summary>
-    ''' Declared without Auto, so strings are marshalled as ANSI, unlike the two readers above.
-    ''' </summary>
-    Declare Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileString" ( _
-                                                ByVal lpAppName As String, _
-                                                ByVal lpKeyName As String, _
-                                                ByVal lpString As String, _
-                                                ByVal lpFileName As String) As Integer
 
     Public Sub New(ByVal strIniFileName As String)
         mstrIniFileName = strIniFileName
