@@ -49,15 +49,8 @@ Partial Public Class Form1
                 strMDBPath = strMDBPathDefault
             End If
 
-            'データベース接続設定
-            ConnectMDB(strMDBPath)
-
-            '開始時処理
-            cn.Open()
-
-            'データベースのチェック
-            '失敗:真 成功:偽
-            If CheckMDB(cn) Then
+            'データベース接続設定・開始時処理・データベースのチェック
+            If OpenMDB(strMDBPath) = False Then
                 'エラーフラグ
                 blnErrorFlag = True
 
@@ -226,6 +219,26 @@ Partial Public Class Form1
         End Try
 
     End Sub
+
+#End Region
+
+#Region "メソッド OpenMDB"
+
+    ''' <summary>
+    ''' Connects cn to strMDBPath (ConnectMDB copies the template where no file is), opens it and
+    ''' checks it. False when the file is not a database of this program; cn is closed then.
+    ''' </summary>
+    Private Function OpenMDB(ByVal strMDBPath As String) As Boolean
+        ConnectMDB(strMDBPath)
+        cn.Open()
+
+        '失敗:真 成功:偽
+        If CheckMDB(cn) Then
+            cn.Close()
+            Return False
+        End If
+        Return True
+    End Function
 
 #End Region
 

@@ -205,6 +205,8 @@ Partial Public Class Form1
             End With
             mcms1.Items.Add(tsmiParent)
 
+            Me.ListView1.ContextMenuStrip = mcms1
+
         Catch ex As Exception
             Throw
         Finally
@@ -267,7 +269,7 @@ Partial Public Class Form1
                             End If
 
                             Dim p As New System.Diagnostics.Process()
-                            p.StartInfo.FileName = """" & dr("Path").ToString & """"
+                            p.StartInfo.FileName = dr("Path").ToString
                             p.StartInfo.Verb = strVerb
                             p.StartInfo.Arguments = strArguments
                             ' WindowStyle is stored as the integer value of ProcessWindowStyle.
@@ -276,16 +278,16 @@ Partial Public Class Form1
                             p.Start()
                             p.Dispose()
                         Else
-                            System.Diagnostics.Process.Start("""" & mstrPath & """")
+                            System.Diagnostics.Process.Start(mstrPath)
                         End If
                     Else
-                        System.Diagnostics.Process.Start("""" & mstrPath & """")
+                        System.Diagnostics.Process.Start(mstrPath)
                     End If
                     dr.Close()
 
                     ' 強制的に開く
                 ElseIf intAppliId = 0 Then
-                    System.Diagnostics.Process.Start("""" & mstrPath & """")
+                    System.Diagnostics.Process.Start(mstrPath)
 
                 Else
                     ' 外部アプリケーションを使って開く
@@ -323,7 +325,7 @@ Partial Public Class Form1
                             End If
 
                             Dim p As New System.Diagnostics.Process()
-                            p.StartInfo.FileName = """" & dr("Path").ToString & """"
+                            p.StartInfo.FileName = dr("Path").ToString
                             p.StartInfo.Verb = strVerb
                             p.StartInfo.Arguments = strArguments
                             p.StartInfo.WindowStyle = CType(dr("WindowStyle"), System.Diagnostics.ProcessWindowStyle)
@@ -331,10 +333,10 @@ Partial Public Class Form1
                             p.Start()
                             p.Dispose()
                         Else
-                            System.Diagnostics.Process.Start("""" & mstrPath & """")
+                            System.Diagnostics.Process.Start(mstrPath)
                         End If
                     Else
-                        System.Diagnostics.Process.Start("""" & mstrPath & """")
+                        System.Diagnostics.Process.Start(mstrPath)
                     End If
                     dr.Close()
 
@@ -613,8 +615,8 @@ Partial Public Class Form1
 #End Region
 
 #Region "ListView"
-    ' データを更新する
-    Private Sub RefreshListView(ByVal strSQL As String)
+    ' データを更新する (strValue は strSQL の ? に入る値)
+    Private Sub RefreshListView(ByVal strSQL As String, Optional ByVal strValue As String = Nothing)
 
         Dim intCount As Integer = 0
         Dim intMod As Integer = 0
@@ -623,6 +625,7 @@ Partial Public Class Form1
 
         Dim cmd As OleDbCommand = cn.CreateCommand()
         Dim dr As OleDbDataReader = Nothing
+        If strValue IsNot Nothing Then cmd.Parameters.AddWithValue("@Value", strValue)
 
         Try
 

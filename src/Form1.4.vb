@@ -654,7 +654,7 @@ Partial Public Class Form1
 
     Private Sub TreeView1_DragDrop(ByVal sender As Object, _
                                    ByVal e As System.Windows.Forms.DragEventArgs) _
-        Handles TreeView1.DragDrop
+        Handles TreeView1.DragDrop, ListView1.DragDrop
 
         Try
             ' ドロップされたデータを取得する。
@@ -669,7 +669,7 @@ Partial Public Class Form1
 
     Private Sub TreeView1_DragEnter(ByVal sender As Object, _
                                     ByVal e As System.Windows.Forms.DragEventArgs) _
-        Handles TreeView1.DragEnter
+        Handles TreeView1.DragEnter, ListView1.DragEnter
 
         ' オブジェクトにデータが含まれ、DataFormats.FileDropとしてデータが取得できる時
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then

@@ -689,13 +689,13 @@ Module Module1
 
             For i = 0 To intKeywordReadDefCount - 1
                 strKeywordSearchString = ""
-                ' List form: every Filter line found in the chosen text is stored as its own tag
+                ' List form: every line of the tag's list found in the chosen text is stored as its own tag
                 ' value.
                 If tblKeywordReadDef(i).SubId = 0 Then
                     If tblKeywordReadDef(i).List = "" Then
                         Continue For
                     End If
-                    tblBaseDef = Split(tblKeywordReadDef(i).Filter, vbCrLf)
+                    tblBaseDef = Split(tblKeywordReadDef(i).List, vbCrLf)
                     For intKeywordID = LBound(tblBaseDef) To UBound(tblBaseDef)
                         ' A SearchRange other than 1 to 3 leaves the search text empty.
                         Select Case tblKeywordReadDef(i).SearchRange
