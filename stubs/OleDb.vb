@@ -62,13 +62,17 @@ Namespace Global.System.Data.OleDb
         Public Sub Open()
             Dim cb As New SqliteConnectionStringBuilder()
             cb.DataSource = DataSource
-            ' Opening a file that is not a database only fails at the first statement, as with
-            ' Jet; the cascading deletes of the schema need the foreign keys switched on.
             mcn = New SqliteConnection(cb.ConnectionString)
-            mcn.Open()
-            Using cmd As New SqliteCommand("PRAGMA foreign_keys = ON", mcn)
-                cmd.ExecuteNonQuery()
-            End Using
+            ' The cascading deletes of the schema need the foreign keys switched on. A file that
+            ' is not a database fails here; it is left to fail at the caller's first statement
+            ' (CheckMDB), where the program looks for that.
+            Try
+                mcn.Open()
+                Using cmd As New SqliteCommand("PRAGMA foreign_keys = ON", mcn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Catch ex As SqliteException
+            End Try
         End Sub
 
         Public Sub Close()
