@@ -638,6 +638,8 @@ Partial Public Class Form1
             With Me.ListView1
 
                 .BeginUpdate()
+                ' Mono refuses to clear the items of a list in virtual mode.
+                .VirtualMode = False
 
                 With .Items
                     .Clear()

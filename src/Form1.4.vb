@@ -280,7 +280,7 @@ Partial Public Class Form1
             End If
 
             '3) ダミーの子ノードを削除
-            TreeView1.Nodes.Remove(e.Node.Nodes.Item(0))
+            e.Node.Nodes.Remove(e.Node.Nodes.Item(0))
             TreeView1.Tag = ""
 
             TreeView1.SelectedNode = Nothing
