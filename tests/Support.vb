@@ -57,12 +57,12 @@ Module Support
         Command(strSQL, values).ExecuteNonQuery()
     End Sub
 
-    ''' <summary>The values of one column, in the order of the query.</summary>
+    ''' <summary>The values of the one column the query selects, in its order.</summary>
     Function Column(ByVal strSQL As String, ByVal ParamArray values() As Object) As List(Of String)
         Dim lst As New List(Of String)
         Dim dr = Command(strSQL, values).ExecuteReader()
         Do While dr.Read()
-            lst.Add(dr(0).ToString())
+            lst.Add(dr(strSQL.Split(" "c)(1).Split("."c).Last()).ToString())
         Loop
         dr.Close()
         Return lst
@@ -89,6 +89,7 @@ Module Support
 
     ''' <summary>Form1 started as the program starts it: the default instance, shown, on strDataSource.</summary>
     Function StartForm1(ByVal strDataSource As String) As Form1
+        cn.Close()
         IO.File.WriteAllText(IniPath, "[Common]" & vbCrLf & "DataSource=" & strDataSource & vbCrLf)
         Dim frm As Form1 = Global.TagListerFree.My.MyProject.Forms.Form1
         frm.Show()
@@ -175,5 +176,48 @@ Module Support
             Threading.Thread.Sleep(20)
         Loop
     End Sub
+
+    ''' <summary>Answers the folder dialog when it shows, with strPath chosen and OK pressed.</summary>
+    Sub AnswerFolderDialog(ByVal dialog As FolderBrowserDialog, ByVal strPath As String)
+        WhenReady(Function() Field(dialog, "form") IsNot Nothing AndAlso CType(Field(dialog, "form"), Form).Visible,
+                  Sub()
+                      dialog.GetType().GetField("selectedPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(dialog, strPath)
+                      CType(Field(dialog, "okButton"), Button).PerformClick()
+                  End Sub)
+    End Sub
+
+    ''' <summary>A copy of the template with the category 漫画 (its files carry [漫画] in their name).</summary>
+    Function OpenCatalogueWithCategory(Optional ByRef intCategory As Integer = 0) As String
+        Dim strPath As String = OpenCopyOfTemplate()
+        intCategory = AddTag(conTagTypeBase, "漫画", "[,]", "漫画")
+        Return strPath
+    End Function
+
+    ''' <summary>Makes strPath executable, as a script that the program can run here.</summary>
+    Sub MakeExecutable(ByVal strPath As String)
+        Process.Start("chmod", "+x """ & strPath & """").WaitForExit()
+    End Sub
+
+    ''' <summary>Selects row intIndex of Form1's list as a click does.</summary>
+    Sub SelectRow(ByVal frm As Form1, ByVal intIndex As Integer)
+        frm.ListView1.SelectedIndices.Clear()
+        frm.ListView1.Items(intIndex).Selected = True
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>The node whose text is strText among nodes, expanded as a click expands it.</summary>
+    Function ExpandNode(ByVal nodes As TreeNodeCollection, ByVal strText As String) As TreeNode
+        Dim node As TreeNode = nodes.Cast(Of TreeNode)().First(Function(n) n.Text = strText)
+        node.Expand()
+        Application.DoEvents()
+        Return node
+    End Function
+
+    ''' <summary>The item of Form1's context menu, or of its submenus, whose text starts with strText.</summary>
+    Function ContextMenuItem(ByVal frm As Form1, ByVal strText As String) As ToolStripMenuItem
+        Dim items As List(Of ToolStripMenuItem) = frm.ListView1.ContextMenuStrip.Items.OfType(Of ToolStripMenuItem)().ToList()
+        items.AddRange(items.SelectMany(Function(i) i.DropDownItems.OfType(Of ToolStripMenuItem)()).ToList())
+        Return items.First(Function(i) i.Text.StartsWith(strText))
+    End Function
 
 End Module
