@@ -220,4 +220,19 @@ Module Support
         Return items.First(Function(i) i.Text.StartsWith(strText))
     End Function
 
+    ''' <summary>Runs act on the dialog of type T as soon as it shows.</summary>
+    Sub WhenShown(Of T As Form)(ByVal act As Action(Of T))
+        Dim frm As T = Nothing
+        WhenReady(Function()
+                      frm = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                      Return frm IsNot Nothing
+                  End Function,
+                  Sub() act(frm))
+    End Sub
+
+    ''' <summary>Clicks a check box as the mouse does: it toggles, then raises Click.</summary>
+    Sub ClickCheckBox(ByVal box As CheckBox)
+        box.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
 End Module
