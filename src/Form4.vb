@@ -134,7 +134,7 @@ Public Class Form4
         Me.Panel1.Enabled = blnTag
         Me.Button3.Enabled = (node IsNot Nothing AndAlso SelectedTagType() <= conTagTypeKeyword)
         ' The built-in tags have negative ids and stay.
-        Me.Button4.Enabled = (blnTag AndAlso CInt(If(blnTag, node.Tag, 0)) > 0)
+        Me.Button4.Enabled = (blnTag AndAlso CInt(node.Tag) > 0)
         mdtKeyword.Rows.Clear()
         If Not blnTag Then Exit Sub
 
