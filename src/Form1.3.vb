@@ -494,7 +494,8 @@ Partial Public Class Form1
                     Me.ToolStripButtonDelete.Enabled = False
                 End If
 
-                Me.ToolStripStatusLabel4.Text = "選択 : " & CStr(ListViewVirtualItemList.Count)
+                Me.ToolStripStatusLabel3.Text = "表示 : " & CStr(ListViewVirtualItemList.Count)
+                Me.ToolStripStatusLabel4.Text = "選択 : 0"
 
             End With
 
@@ -552,6 +553,14 @@ Partial Public Class Form1
                         ' アクセス日付
                         cmd.CommandText = "DELETE FROM tblTagData WHERE Id=" & intId & " AND TagId=" & (-9)
                         cmd.ExecuteNonQuery()
+
+                        ' 実行回数タグ (OpenListItem counts up from mintRunCount)
+                        cmd.CommandText = "UPDATE tblTagData SET [Value]=0 WHERE Id=? AND TagId=?"
+                        cmd.Parameters.AddWithValue("@Id", intId)
+                        cmd.Parameters.AddWithValue("@TagId", conTagIdRunCount)
+                        cmd.ExecuteNonQuery()
+                        cmd.Parameters.Clear()
+                        If intId = mintId Then mintRunCount = 0
 
                         .Items(i).Tag = Join( _
                                           New String() _
@@ -626,6 +635,8 @@ Partial Public Class Form1
         Dim cmd As OleDbCommand = cn.CreateCommand()
         Dim dr As OleDbDataReader = Nothing
         If strValue IsNot Nothing Then cmd.Parameters.AddWithValue("@Value", strValue)
+        mstrListSQL = strSQL
+        mstrListValue = strValue
 
         Try
 

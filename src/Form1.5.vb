@@ -230,14 +230,12 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Loads the tree again, then the list of the node that was selected.
+    ''' Loads the tree again, then what the list was showing.
     ''' </summary>
     Private Sub ReloadTree()
-        Dim node As TreeNode = Me.TreeView1.SelectedNode
-
         InitializeTreeView()
-        If node IsNot Nothing Then
-            TreeView1_AfterSelect(Me.TreeView1, New TreeViewEventArgs(node))
+        If mstrListSQL IsNot Nothing Then
+            RefreshListView(mstrListSQL, mstrListValue)
         End If
     End Sub
 

@@ -19,6 +19,9 @@ Partial Public Class Form1
     Private mintTagId As Integer
     Private mintRate As Integer
     Private mintRunCount As Integer
+    ' What RefreshListView last listed, which ReloadTree lists again.
+    Private mstrListSQL As String
+    Private mstrListValue As String
 
 #Region " Windows フォーム デザイナで必要です。 "
 

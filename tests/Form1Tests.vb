@@ -243,6 +243,7 @@ Public Class Form1Tests
         Assert.That(Scalar("SELECT COUNT(*) FROM tblMainData"), [Is].EqualTo(0))
         Assert.That(Scalar("SELECT COUNT(*) FROM tblTagData"), [Is].EqualTo(0))
         Assert.That(mfrm.ListView1.Items.Count, [Is].EqualTo(0))
+        Assert.That(mfrm.ToolStripStatusLabel3.Text & "  " & mfrm.ToolStripStatusLabel4.Text, [Is].EqualTo("表示 : 0  選択 : 0"))
     End Sub
 
     <Test()>
@@ -270,6 +271,11 @@ Public Class Form1Tests
         Assert.That(Scalar("SELECT RunCount FROM tblMainData"), [Is].EqualTo(0))
         Assert.That(Scalar("SELECT COUNT(*) FROM tblTagData WHERE TagId=?", conTagIdDateAccess), [Is].EqualTo(0))
         Assert.That(mfrm.ListView1.Items(0).SubItems(8).Text, [Is].EqualTo("0"))
+        Assert.That(Scalar("SELECT Value FROM tblTagData WHERE TagId=?", conTagIdRunCount).ToString, [Is].EqualTo("0"))
+
+        ' Run again without selecting it anew: the count starts from 0.
+        ContextMenuItem(mfrm, "viewer").PerformClick()
+        Assert.That(Scalar("SELECT RunCount FROM tblMainData"), [Is].EqualTo(1))
     End Sub
 
     <Test()>
@@ -323,12 +329,16 @@ Public Class Form1Tests
 
     <Test()>
     Public Sub ReloadShowsWhatWasRegisteredMeanwhile()
-        mfrm = StartForm1(mstrDatabase)
+        StartWith("[漫画] a.txt", "[漫画] b.txt")
         AddTag(conTagTypeBase, "小説", "[,]", "小説")
 
         mfrm.ToolStripMenuItemReload.PerformClick()
 
         Assert.That(mfrm.TreeView1.Nodes(1).Text, [Is].EqualTo("小説"))
+        ' Each reload lists again what the list showed.
+        Execute("DELETE FROM tblMainData WHERE Name=?", "[漫画] b.txt")
+        mfrm.ToolStripMenuItemReload.PerformClick()
+        Assert.That(ListTitles(), [Is].EqualTo({"a"}))
     End Sub
 
     <Test()>
