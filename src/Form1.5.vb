@@ -117,7 +117,12 @@ Partial Public Class Form1
                 .Filter = "データベース (*.mdb)|*.mdb"
                 .FileName = IO.Path.GetFileName(cn.DataSource)
                 If .ShowDialog() = DialogResult.OK Then
-                    IO.File.Copy(cn.DataSource, .FileName, True)
+                    ' A copy onto the open catalogue itself would empty it.
+                    If String.Compare(IO.Path.GetFullPath(.FileName), IO.Path.GetFullPath(cn.DataSource), True) = 0 Then
+                        MsgBox("開いているデータベースそのものには、バックアップできません。別のファイル名を指定してください。", MsgBoxStyle.Exclamation)
+                    Else
+                        IO.File.Copy(cn.DataSource, .FileName, True)
+                    End If
                 End If
             End With
         Catch ex As Exception

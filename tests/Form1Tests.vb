@@ -388,6 +388,13 @@ Public Class Form1Tests
     <Test()>
     Public Sub BackupCopiesTheDatabaseToAChosenFile()
         StartWith("[漫画] a.txt")
+        ' The open catalogue itself, its overwrite confirmed, is refused.
+        AnswerFileDialog(mfrm.SaveFileDialog1, mstrDatabase)
+        Dim texts As List(Of String) = AnswerMessageBoxes(DialogResult.OK, DialogResult.OK)
+        mfrm.ToolStripMenuItemBuckup.PerformClick()
+        Assert.That(texts.Last(), Does.StartWith("開いているデータベースそのものには"))
+        Assert.That(Column("SELECT Name FROM tblMainData"), [Is].EqualTo({"[漫画] a.txt"}))
+
         Dim strBackup As String = IO.Path.Combine(NewFolder(), "backup.mdb")
         AnswerFileDialog(mfrm.SaveFileDialog1, strBackup)
 
