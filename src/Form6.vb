@@ -43,8 +43,8 @@ Public Class Form6
                 mtx.Commit()
 
                 ' The parent is notified only after the commit, so it sees the committed settings.
-                ' It is notified only when mblnUpdateFlg was set by adding, deleting or leaving
-                ' the name box.
+                ' It is notified only when mblnUpdateFlg was set by adding, deleting, leaving
+                ' the name box or changing the path.
                 If mblnUpdateFlg Then
 
 
@@ -385,6 +385,9 @@ Public Class Form6
                 .OpenFileDialog1.FileName = Path.GetFileName(.TextBox2.Text)
                 If .OpenFileDialog1.ShowDialog = DialogResult.OK Then
                     .TextBox2.Text = .OpenFileDialog1.FileName
+                    ' Set in code, the path is not Modified, so it is written here.
+                    UpdateAppliDef()
+                    mblnUpdateFlg = True
                 End If
             End With
         Catch ex As Exception
@@ -667,6 +670,8 @@ Public Class Form6
 
                     'フォーカスロスト後の項目変更も検知するためリセット
                     .TextBox2.Modified = False
+
+                    mblnUpdateFlg = True
 
                 End If
             End With

@@ -142,13 +142,15 @@ Public Class DialogTests
         Assert.That(ExpandNode(mfrm.TreeView1.Nodes, "漫画").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text), Does.Contain("作者"))
     End Sub
 
-    <Test()>
-    Public Sub ProgramSettingsOkKeepsAnAddedProgramAndTheContextMenuOffersIt()
-        Dim strProgram As String = MakeFile(NewFolder(), "viewer.exe", "#!/bin/sh" & vbLf)
+    ''' <summary>
+    ''' Starts Form1, opens Form6, chooses strProgram with button's file dialog (Add or "…") and
+    ''' presses OK: the path is kept and the context menu offers the program.
+    ''' </summary>
+    Private Sub ChooseProgramInForm6(ByVal strProgram As String, ByVal button As Func(Of Form6, Button))
         mfrm = StartForm1(mstrDatabase)
         WhenShown(Of Form6)(Sub(f)
                                 AnswerFileDialog(f.OpenFileDialog1, strProgram)
-                                f.Button3.PerformClick()
+                                button(f).PerformClick()
                                 f.Button1.PerformClick()
                             End Sub)
 
@@ -156,6 +158,18 @@ Public Class DialogTests
 
         Assert.That(Column("SELECT Path FROM tblExternalApplicationDef"), [Is].EqualTo({strProgram}))
         Assert.That(ContextMenuItem(mfrm, "viewer").Tag, [Is].EqualTo(1))
+    End Sub
+
+    <Test()>
+    Public Sub ProgramSettingsOkKeepsAnAddedProgramAndTheContextMenuOffersIt()
+        Dim strProgram As String = MakeFile(NewFolder(), "viewer.exe", "#!/bin/sh" & vbLf)
+        ChooseProgramInForm6(strProgram, Function(f) f.Button3)
+
+        ' Its file gone, the next start leaves it out; another file chosen with "…" is kept and
+        ' offered at once.
+        CloseForm1()
+        IO.File.Delete(strProgram)
+        ChooseProgramInForm6(MakeFile(NewFolder(), "viewer2.exe", "#!/bin/sh" & vbLf), Function(f) f.Button5)
     End Sub
 
     <Test()>
