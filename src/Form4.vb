@@ -12,9 +12,6 @@ Public Class Form4
 
     Private mtx As OleDbTransaction = cn.BeginTransaction
     Private mblnCommitFlg As Boolean
-    ''' <summary>The keyword rows (tblKeywordDef) of the tag being edited.</summary>
-    Private mdtKeyword As New DataTable
-
     ''' <summary>DistinctionString of the tag being edited, which Form7 edits.</summary>
     Public Property DestinctionString() As String
         Get
@@ -70,9 +67,10 @@ Public Class Form4
                 .DisplayMember = "Name"
             End With
 
-            mdtKeyword.Columns.Add("Value", GetType(String))
-            mdtKeyword.Columns.Add("Filter", GetType(String))
-            Me.DataGridView1.DataSource = mdtKeyword
+            ' The keyword rows (tblKeywordDef) of the tag being edited. The grid is not bound:
+            ' Mono's grid bound to a DataTable loses typed rows and adds empty ones.
+            Me.DataGridView1.Columns.Add("Value", "Value")
+            Me.DataGridView1.Columns.Add("Filter", "Filter")
 
             InitializeTreeView()
         Catch ex As Exception
@@ -135,7 +133,7 @@ Public Class Form4
         Me.Button3.Enabled = (node IsNot Nothing AndAlso SelectedTagType() <= conTagTypeKeyword)
         ' The built-in tags have negative ids and stay.
         Me.Button4.Enabled = (blnTag AndAlso CInt(node.Tag) > 0)
-        mdtKeyword.Rows.Clear()
+        Me.DataGridView1.Rows.Clear()
         If Not blnTag Then Exit Sub
 
         Using cmd As New OleDbCommand("SELECT * FROM tblTagDef WHERE TagId=?", cn, mtx)
@@ -163,7 +161,7 @@ Public Class Form4
             cmd.Parameters.AddWithValue("@TagId", node.Tag)
             Using dr As OleDbDataReader = cmd.ExecuteReader()
                 Do While dr.Read
-                    mdtKeyword.Rows.Add(dr("Value").ToString, dr("Filter").ToString)
+                    Me.DataGridView1.Rows.Add(dr("Value").ToString, dr("Filter").ToString)
                 Loop
             End Using
         End Using
@@ -205,14 +203,15 @@ Public Class Form4
         End Using
         Me.DataGridView1.EndEdit()
         Dim intSubId As Integer = 0
-        For Each row As DataRow In mdtKeyword.Rows
-            If row.RowState <> DataRowState.Deleted Then
+        For Each row As DataGridViewRow In Me.DataGridView1.Rows
+            ' A row with neither a value nor a filter is not stored.
+            If (CStr(row.Cells(0).Value) & CStr(row.Cells(1).Value)) <> "" Then
                 intSubId += 1
                 Using cmd As New OleDbCommand("INSERT INTO tblKeywordDef (TagId, SubId, Value, Filter) VALUES (?, ?, ?, ?)", cn, mtx)
                     cmd.Parameters.AddWithValue("@TagId", node.Tag)
                     cmd.Parameters.AddWithValue("@SubId", intSubId)
-                    cmd.Parameters.AddWithValue("@Value", row("Value").ToString)
-                    cmd.Parameters.AddWithValue("@Filter", ToCrLf(row("Filter").ToString))
+                    cmd.Parameters.AddWithValue("@Value", CStr(row.Cells(0).Value) & "")
+                    cmd.Parameters.AddWithValue("@Filter", ToCrLf(CStr(row.Cells(1).Value) & ""))
                     cmd.ExecuteNonQuery()
                 End Using
             End If

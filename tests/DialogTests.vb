@@ -60,18 +60,35 @@ Public Class DialogTests
         f.TextBox3.Text = strMarks
     End Sub
 
+    ''' <summary>Types strText into a cell of the grid's row intRow, the new-row line included, as the keyboard does.</summary>
+    Private Shared Sub TypeInGrid(ByVal grid As DataGridView, ByVal intRow As Integer, ByVal intColumn As Integer, ByVal strText As String)
+        grid.CurrentCell = grid.Rows(intRow).Cells(intColumn)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = strText
+        grid.EndEdit()
+        Application.DoEvents()
+    End Sub
+
     <Test()>
     Public Sub TagsDefinedInTagSettingsFileAndParseTheFilesThatMatch()
         mfrm = StartForm1(mstrDatabase)
         WhenShown(Of Form4)(Sub(f)
                                 AddTagInForm4(f, 0, "小説", "小説" & vbLf & "ノベル", "[,]")
                                 AddTagInForm4(f, 1, "作者", "", "(,)")
+                                ' Each keyword row typed is kept; the empty new-row line is not stored.
+                                AddTagInForm4(f, 2, "ジャンル", "", "")
+                                TypeInGrid(f.DataGridView1, 0, 0, "SF")
+                                TypeInGrid(f.DataGridView1, 0, 1, "S\.F")
+                                TypeInGrid(f.DataGridView1, 1, 0, "ホラー")
+                                f.DataGridView1.CurrentCell = f.DataGridView1.Rows(2).Cells(0)
                                 f.Button1.PerformClick()
                             End Sub)
 
         mfrm.ToolStripMenuItemTagConfig.PerformClick()
 
         Assert.That(mfrm.TreeView1.Nodes(1).Text, [Is].EqualTo("小説"))
+        Assert.That(Column("SELECT Value FROM tblKeywordDef ORDER BY SubId"), [Is].EqualTo({"SF", "ホラー"}))
+        Assert.That(Column("SELECT Filter FROM tblKeywordDef ORDER BY SubId"), [Is].EqualTo({"S\.F", ""}))
         Dim intNovel As Integer = CInt(Scalar("SELECT TagId FROM tblTagDef WHERE Name='小説'"))
         AddReadRule(intNovel, CInt(Scalar("SELECT TagId FROM tblTagDef WHERE Name='作者'")))
         AddFileData(New ArrayList({MakeFile(NewFolder(), "[ノベル] (山田) 本.txt")}))
