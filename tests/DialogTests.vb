@@ -191,7 +191,13 @@ Public Class DialogTests
 
     <Test()>
     Public Sub HelpPageShipsBesideTheProgram()
-        Assert.That(IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, conHelpName)), Does.Contain("タグ設定"))
+        Dim strPage As String = IO.File.ReadAllText(IO.Path.Combine(Application.StartupPath, conHelpName))
+        ' The page names the menus as they read.
+        Using frm As New Form1
+            For Each item As ToolStripMenuItem In {frm.ToolStripMenuItemReconnect, frm.ToolStripMenuItemTagConfig, frm.ToolStripMenuItemReadConfig, frm.ToolStripMenuItemAppliConfig}
+                Assert.That(strPage, Does.Contain(item.Text.Split("("c)(0)))
+            Next
+        End Using
     End Sub
 
     <Test()>
