@@ -404,6 +404,7 @@ Partial Public Class Form1
                 Else
                     'ステータスバー
                     .StatusStrip1.Visible = False
+                    .ToolStripContainer1.BottomToolStripPanelVisible = False
                     'ツールバー メニュー ステータスバー
                     .ToolStripMenuItemStatusStrip.Checked = False
                 End If

@@ -171,6 +171,8 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItemStatusStrip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemStatusStrip.Click
         Me.ToolStripMenuItemStatusStrip.Checked = Not Me.ToolStripMenuItemStatusStrip.Checked
         Me.StatusStrip1.Visible = Me.ToolStripMenuItemStatusStrip.Checked
+        ' Mono lays out the container again only when its panel comes or goes.
+        Me.ToolStripContainer1.BottomToolStripPanelVisible = Me.ToolStripMenuItemStatusStrip.Checked
     End Sub
 
     '概要: 大アイコン・小アイコン・一覧・詳細 (メニューバーとツールバー1)
