@@ -165,6 +165,8 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItemToolStrip1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemToolStrip1.Click
         Me.ToolStripMenuItemToolStrip1.Checked = Not Me.ToolStripMenuItemToolStrip1.Checked
         Me.ToolStrip1.Visible = Me.ToolStripMenuItemToolStrip1.Checked
+        ' Mono does not lay out the container again by itself; the row of a hidden bar would stay.
+        Me.ToolStripContainer1.PerformLayout()
     End Sub
 
     '概要: ステータスバーの表示・非表示
