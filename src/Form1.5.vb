@@ -294,15 +294,18 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The tags of file intId as "Name:Value" in the tree's order, a category by its name alone.
+    ''' The category, data and keyword tags of file intId as "Name:Value" in the tree's order, a
+    ''' category by its name alone; the file and history tags are the list's columns.
     ''' </summary>
     Private Function GetTagInformation(ByVal intId As Integer) As String
         Dim lstTags As New List(Of String)
 
         Using cmd As OleDbCommand = cn.CreateCommand()
             cmd.CommandText = "SELECT tblTagDef.Name, tblTagData.Value FROM tblTagData INNER JOIN tblTagDef ON tblTagData.TagId=tblTagDef.TagId" & _
-                              " WHERE tblTagData.Id=? ORDER BY tblTagDef.TagType, tblTagDef.Priority, tblTagData.SeqId"
+                              " WHERE tblTagData.Id=? AND tblTagDef.TagType BETWEEN ? AND ? ORDER BY tblTagDef.TagType, tblTagDef.Priority, tblTagData.SeqId"
             cmd.Parameters.AddWithValue("@Id", intId)
+            cmd.Parameters.AddWithValue("@TagTypeBase", conTagTypeBase)
+            cmd.Parameters.AddWithValue("@TagTypeKeyword", conTagTypeKeyword)
             Using dr As OleDbDataReader = cmd.ExecuteReader()
                 Do While dr.Read
                     If dr("Value").ToString = "" Then

@@ -164,7 +164,8 @@ Public Class Form1Tests
 
     <Test()>
     Public Sub SelectingAFileEnablesRunAndDeleteAndShowsItsTags()
-        StartWith("[漫画] 空の本.txt")
+        AddReadRule(mintCategory, AddTag(conTagTypeData, "作者", "(,)"))
+        StartWith("[漫画] (山田) 空の本.txt")
         blnTagInformation = True
         Assert.That(mfrm.ToolStripMenuItemRun.Enabled, [Is].False)
 
@@ -172,7 +173,8 @@ Public Class Form1Tests
 
         Assert.That(mfrm.ToolStripMenuItemRun.Enabled AndAlso mfrm.ToolStripButtonDelete.Enabled)
         Assert.That(mfrm.ToolStripStatusLabel4.Text, [Is].EqualTo("選択 : 1"))
-        Assert.That(mfrm.ToolStripStatusLabel1.Text, Does.StartWith("漫画  タイトル:空の本  拡張子:txt  評価:" & conRateStill))
+        ' What the list's columns show already is left out.
+        Assert.That(mfrm.ToolStripStatusLabel1.Text, [Is].EqualTo("漫画  作者:山田"))
         blnTagInformation = False
     End Sub
 
