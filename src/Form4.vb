@@ -204,14 +204,16 @@ Public Class Form4
         Me.DataGridView1.EndEdit()
         Dim intSubId As Integer = 0
         For Each row As DataGridViewRow In Me.DataGridView1.Rows
+            Dim strValue As String = CStr(row.Cells(0).Value) & ""
+            Dim strFilter As String = CStr(row.Cells(1).Value) & ""
             ' A row with neither a value nor a filter is not stored.
-            If (CStr(row.Cells(0).Value) & CStr(row.Cells(1).Value)) <> "" Then
+            If strValue & strFilter <> "" Then
                 intSubId += 1
                 Using cmd As New OleDbCommand("INSERT INTO tblKeywordDef (TagId, SubId, Value, Filter) VALUES (?, ?, ?, ?)", cn, mtx)
                     cmd.Parameters.AddWithValue("@TagId", node.Tag)
                     cmd.Parameters.AddWithValue("@SubId", intSubId)
-                    cmd.Parameters.AddWithValue("@Value", CStr(row.Cells(0).Value) & "")
-                    cmd.Parameters.AddWithValue("@Filter", ToCrLf(CStr(row.Cells(1).Value) & ""))
+                    cmd.Parameters.AddWithValue("@Value", strValue)
+                    cmd.Parameters.AddWithValue("@Filter", ToCrLf(strFilter))
                     cmd.ExecuteNonQuery()
                 End Using
             End If
