@@ -242,9 +242,12 @@ Partial Public Class Form1
     ''' Loads the tree again, then what the list was showing.
     ''' </summary>
     Private Sub ReloadTree()
+        ' Clearing the tree selects other nodes, whose AfterSelect lists them; keep what was listed.
+        Dim strListSQL As String = mstrListSQL
+        Dim strListValue As String = mstrListValue
         InitializeTreeView()
-        If mstrListSQL IsNot Nothing Then
-            RefreshListView(mstrListSQL, mstrListValue)
+        If strListSQL IsNot Nothing Then
+            RefreshListView(strListSQL, strListValue)
         End If
     End Sub
 

@@ -341,6 +341,14 @@ Public Class Form1Tests
         Execute("DELETE FROM tblMainData WHERE Name=?", "[漫画] b.txt")
         mfrm.ToolStripMenuItemReload.PerformClick()
         Assert.That(ListTitles(), [Is].EqualTo({"a"}))
+
+        ' A clicked node is listed again, with a file only it lists that came meanwhile.
+        mfrm.TreeView1.SelectedNode = mfrm.TreeView1.Nodes(0)
+        Execute("INSERT INTO tblMainData (Id, Title, Name, Path, Extension, [Size], Rate, RunCount, TagId, ProcessingSign, IsExist, [Note])" & _
+                " VALUES (99, 'c', '[漫画] c.txt', ?, '.txt', 0, 0, 0, ?, 0, -1, '')", mstrFolder, mintCategory)
+        Execute("INSERT INTO tblTagData VALUES (99, ?, ?, Null, 0, '', '', 0, 0, 0)", Scalar("SELECT MAX(SeqId) + 1 FROM tblTagData"), mintCategory)
+        mfrm.ToolStripMenuItemReload.PerformClick()
+        Assert.That(ListTitles(), [Is].EqualTo({"a", "c"}))
     End Sub
 
     <Test()>
