@@ -242,12 +242,15 @@ Partial Public Class Form1
     ''' Loads the tree again, then what the list was showing.
     ''' </summary>
     Private Sub ReloadTree()
-        ' Clearing the tree selects other nodes, whose AfterSelect lists them; keep what was listed.
-        Dim strListSQL As String = mstrListSQL
-        Dim strListValue As String = mstrListValue
-        InitializeTreeView()
-        If strListSQL IsNot Nothing Then
-            RefreshListView(strListSQL, strListValue)
+        ' Clearing the tree selects the other roots; AfterSelect lists none of them meanwhile.
+        mblnInitializeFlag = True
+        Try
+            InitializeTreeView()
+        Finally
+            mblnInitializeFlag = False
+        End Try
+        If mstrListSQL IsNot Nothing Then
+            RefreshListView(mstrListSQL, mstrListValue)
         End If
     End Sub
 
