@@ -211,8 +211,8 @@ Partial Public Class Form1
                     ToolStripStatusLabel2.Text="展開 : " & e.Node.Nodes.Count
                 End If
 
-                '4) ノードのタグを分割
-                strArray = Split(e.Node.Tag.ToString(), "/")
+                '4) ノードのタグを分割 (a value in the condition may hold "/" itself)
+                strArray = Split(e.Node.Tag.ToString(), "/", 2)
 
                 '5) 検索条件のSQLを作成
                 strQuery = "SELECT * FROM tblMainData " & _

@@ -132,6 +132,20 @@ Public Class Form1Tests
     End Sub
 
     <Test()>
+    Public Sub AValueWithASlashListsItsFiles()
+        Dim intForm As Integer = AddTag(conTagTypeKeyword, "形式", "", "", "", False, 2)
+        Execute("INSERT INTO tblKeywordDef (TagId, SubId, Value, Filter) VALUES (?, 1, '文庫/新書', 'a')", intForm)
+        AddReadRule(mintCategory, intForm)
+        StartWith("[漫画] a.txt", "[漫画] b.txt")
+        Dim lstMessages As List(Of String) = AnswerMessageBoxes(DialogResult.OK)
+
+        mfrm.TreeView1.SelectedNode = ExpandNode(ExpandNode(mfrm.TreeView1.Nodes, "漫画").Nodes, "形式").Nodes(0)
+
+        Assert.That(lstMessages, [Is].Empty)
+        Assert.That(ListTitles(), [Is].EqualTo({"a"}))
+    End Sub
+
+    <Test()>
     Public Sub DatesAreGroupedByYearAndMonthAndReadingsByInitial()
         StartWith("[漫画] あい.txt")
         Dim strToday As String = Date.Now.ToString("yyyy-MM-dd")
