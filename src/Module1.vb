@@ -357,8 +357,8 @@ Module Module1
                 ' row is deleted.
                 If blnFind Then
                     ' Clearing ProcessingSign makes the parsing pass below rebuild this row's tags
-                    ' and columns.
-                    If blnReread Then
+                    ' and columns. A reread path that is not stored yet is inserted as a new file.
+                    If blnReread And intDataID > 0 Then
                         cm.CommandText = _
                         "UPDATE tblMainData " & _
                         "SET Title='" & strMainTitle.Replace("'", "''") & "'," & _

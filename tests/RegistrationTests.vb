@@ -51,6 +51,16 @@ Public Class RegistrationTests
     End Sub
 
     <Test()>
+    Public Sub ARereadPathNotYetStoredIsRegistered()
+        Dim strPath As String = MakeFile(mstrFolder, "[漫画] 本.txt")
+
+        AddFileData(New ArrayList({strPath}), True)
+
+        Assert.That(Column("SELECT Path FROM tblMainData"), [Is].EqualTo({strPath}))
+        Assert.That(Scalar("SELECT COUNT(*) FROM tblTagData WHERE Id=0"), [Is].EqualTo(0))
+    End Sub
+
+    <Test()>
     Public Sub DataTagsAreParsedFromMarksAndDelimitersNestedAndDatesNormalised()
         Dim intAuthor As Integer = AddTag(conTagTypeData, "作者", "(,)", "", "、")
         Dim intAlias As Integer = AddTag(conTagTypeData, "別名", "｛,｝")
