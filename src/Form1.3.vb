@@ -149,6 +149,7 @@ Partial Public Class Form1
 
                         ico = System.Drawing.Icon.ExtractAssociatedIcon(dr("Path").ToString)
                         .Image = ico.ToBitmap
+                        ico.Dispose()
                         AddHandler .Click, AddressOf ListItemRunProgram
                     End With
                 End If

@@ -241,7 +241,7 @@ Partial Public Class Form1
         Dim boolParentTag As Boolean                    '上位がタグかどうか
         Dim boolMain As Boolean
         Dim cmd As OleDbCommand = cn.CreateCommand()
-        Dim dr As OleDbDataReader
+        Dim dr As OleDbDataReader = Nothing
 
         Dim intNowTagId As Integer                      '処理しているタグID
         Dim intCount As Integer
@@ -642,6 +642,11 @@ Partial Public Class Form1
             nodeChild = Nothing
             nodeValue = Nothing
             nodeParent = Nothing
+
+            ' A row that throws leaves the reader open; it is closed here in all cases.
+            If dr IsNot Nothing Then
+                dr.Close()
+            End If
 
             ' cmd is created on every expand, including the early exits, and is disposed here in
             ' all cases.

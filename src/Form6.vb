@@ -136,6 +136,7 @@ Public Class Form6
                         ico = Icon.ExtractAssociatedIcon(dr("Path").ToString())
                         'アイコンを表示しておく
                         .ImageList1.Images.Add(dr("AppliId").ToString(), ico)
+                        ico.Dispose()
                         node.ImageKey = dr("AppliId").ToString()
                         node.SelectedImageKey = dr("AppliId").ToString()
                     Else
@@ -525,8 +526,8 @@ Public Class Form6
     ''' </summary>
     Private Sub TreeView1_AfterSelect(sender As System.Object, e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         Dim cms As New OleDbCommand("", cn, mtx)
+        Dim dr As OleDbDataReader = Nothing
         Try
-            Dim dr As OleDbDataReader
             Dim intAppliId As Integer
             With Me
                 '選択された外部アプリケーションIDを取得
@@ -580,6 +581,8 @@ Public Class Form6
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)
         Finally
+            ' A folder lookup that throws leaves the reader open; it is closed here in all cases.
+            If Not dr Is Nothing Then dr.Close()
             If Not cms Is Nothing Then
                 cms.Dispose()
                 cms = Nothing

@@ -27,7 +27,7 @@ Public Class ListViewVirtualItemComparer
             Return Me._column
         End Get
         Set(ByVal value As Integer)
-            If Me._column < 0 OrElse Me._column > 8 Then
+            If value < 0 OrElse value > 8 Then
                 Throw New ArgumentOutOfRangeException()
             End If
 

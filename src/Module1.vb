@@ -886,6 +886,7 @@ Module Module1
             Loop
             rs.Close()
         Catch ex As Exception
+            If Not rs Is Nothing Then rs.Close()
             If Not objExcel Is Nothing Then Marshal.ReleaseComObject(objExcel)
         End Try
 
