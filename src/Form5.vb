@@ -29,7 +29,7 @@ Public Class Form5
 
     End Sub
 
-    Private Sub Form6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mblnCommitFlg = False
             mstrImageKey = "standardYellow Folder"
@@ -44,7 +44,7 @@ Public Class Form5
     ''' Commit only when OK set mblnCommitFlg. Cancel, the close box or any other close path rolls
     ''' back. mtx is disposed either way and cannot be reused.
     ''' </summary>
-    Private Sub Form6_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub Form5_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
             If mblnCommitFlg Then
                 mtx.Commit()

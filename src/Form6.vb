@@ -18,7 +18,7 @@ Public Class Form6
     ''' <summary>
     ''' フォーム表示時の処理
     ''' </summary>
-    Private Sub Form9_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form6_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         ' Both flags start False on each load, so nothing is committed unless OK is pressed.
         mblnCommitFlg = False
         mblnUpdateFlg = False
@@ -33,7 +33,7 @@ Public Class Form6
     ''' <summary>
     ''' フォームが閉じた後の処理
     ''' </summary>
-    Private Sub Form9_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub Form6_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         Try
             ' Closing by any route other than OK, including the window's close box, leaves
             ' mblnCommitFlg False, so the transaction is rolled back.
