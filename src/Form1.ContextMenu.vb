@@ -23,8 +23,8 @@ Partial Public Class Form1
                     Do While dr.Read
 
                         xn1 = .Add(dr("Name").ToString())
-                        xn1.ImageIndex = 0
-                        xn1.SelectedImageIndex = 1
+                        xn1.ImageIndex = conImageIndexFolderClosed
+                        xn1.SelectedImageIndex = conImageIndexFolderOpened
 
                         ' Node tag format is "k SeqId TagType TagId IsDate
                         ' IsFuriganaNode/TagId=n". SeqId is always the literal 'dummy' from the
@@ -367,7 +367,7 @@ Partial Public Class Form1
                 ' with tblMainData.
                 cmd.CommandText = "UPDATE tblTagData SET [Value]=" & mintRunCount & _
                                   " WHERE Id=" & mintId & _
-                                  " AND TagId=" & (-10)
+                                  " AND TagId=" & conTagIdRunCount
                 cmd.ExecuteNonQuery()
 
                 ' Each run adds one TagId -9 row holding the access time. ListItemReset deletes
@@ -377,7 +377,7 @@ Partial Public Class Form1
                                                                     { _
                                                                       mintId.ToString, _
                                                                       intMaxSeqId.ToString, _
-                                                                      (-9).ToString, _
+                                                                      conTagIdDateAccess.ToString, _
                                                                       "Null", _
                                                                       "0", _
                                                                       "'" & dt.ToString("yyyy-MM-dd HH:mm:ss") & "'", _
@@ -411,7 +411,7 @@ Partial Public Class Form1
                     .SubItems(8).Text = mintRunCount.ToString
                     ' Image 2 marks a run item; image 4 below marks an item whose file no longer
                     ' exists.
-                    .ImageIndex = 2
+                    .ImageIndex = conImageIndexFile
                 End With
 
             Else
@@ -419,7 +419,7 @@ Partial Public Class Form1
                 cmd.CommandText = "UPDATE tblMainData SET IsExist=False WHERE Id=" & mintId
                 cmd.ExecuteNonQuery()
 
-                ListView1.Items(mintListIndex).ImageIndex = 4
+                ListView1.Items(mintListIndex).ImageIndex = conImageIndexUnknown
                 ListView1.RedrawItems(mintListIndex, mintListIndex, True)
             End If
 
@@ -552,7 +552,7 @@ Partial Public Class Form1
                         cmd.ExecuteNonQuery()
 
                         ' アクセス日付
-                        cmd.CommandText = "DELETE FROM tblTagData WHERE Id=" & intId & " AND TagId=" & (-9)
+                        cmd.CommandText = "DELETE FROM tblTagData WHERE Id=" & intId & " AND TagId=" & conTagIdDateAccess
                         cmd.ExecuteNonQuery()
 
                         ' 実行回数タグ (OpenListItem counts up from mintRunCount)

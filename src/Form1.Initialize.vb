@@ -28,7 +28,7 @@ Partial Public Class Form1
 
             'イニファイルハンドラの生成
             Dim strMDBPathDefault As String
-            Dim strIniPath As String = IO.Path.Combine(Application.StartupPath, "TagLister.ini")
+            Dim strIniPath As String = IO.Path.Combine(Application.StartupPath, conININame)
             iniFileHandler = New IniFileHandler(strIniPath)
 
             ' InitializeForm runs before ConnectMDB because InitializeTitle, called at the end of
@@ -37,7 +37,7 @@ Partial Public Class Form1
             InitializeForm()
 
             '既定のデータベースパス
-            strMDBPathDefault = IO.Path.Combine(Application.StartupPath, "default.mdb")
+            strMDBPathDefault = IO.Path.Combine(Application.StartupPath, conDefaultName)
 
             'データベースパスを設定ファイルより取得
             Dim strMDBPath As String
@@ -171,7 +171,7 @@ Partial Public Class Form1
             Dim strDBPath As String
             ' The template is a file named 'database' with no extension, kept in the startup
             ' folder. It is copied over strMDBPath only when that path does not exist yet.
-            strDBPath = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, "database")
+            strDBPath = System.IO.Path.Combine(System.Windows.Forms.Application.StartupPath, conMDBName)
 
             '指定のデータベースが存在しない場合
             If IO.File.Exists(strMDBPath) = False Then
@@ -316,9 +316,9 @@ Partial Public Class Form1
         ' cn.DataSource comes from the connection string, so the title shows the path passed to
         ' ConnectMDB.
         If blnDatabasePath = True Then
-            Me.Text = "TagListerLight - [" & cn.DataSource & "]"
+            Me.Text = conAppliTitle & " - [" & cn.DataSource & "]"
         Else
-            Me.Text = "TagListerLight"
+            Me.Text = conAppliTitle
         End If
 
     End Sub

@@ -312,7 +312,7 @@ Partial Public Class Form1
                 strArray4 = Split(strArray3(0), " ")
 
                 '上位タグの時
-                If strArray4(0) = "k" And CInt(strArray4(2)) = 1 Then
+                If strArray4(0) = "k" And CInt(strArray4(2)) = conTagTypeBase Then
                     boolParentTag = True
                 Else
                     boolParentTag = False
@@ -329,7 +329,7 @@ Partial Public Class Form1
                     Case "k"
 
                         '■ 書籍の時　→　常に、分類直下のタグを表示
-                        If CInt(strArray2(2)) = 1 Then
+                        If CInt(strArray2(2)) = conTagTypeBase Then
 
                             strQuery = "SELECT tblTagDef.TagType, tblTemp.TagId, " _
                                      & "tblTagDef.Name, tblTagDef.Priority, " _
@@ -339,7 +339,7 @@ Partial Public Class Form1
                                      & "         FROM tblFileReadDef AS tblRead " _
                                      & "        WHERE tblRead.SettingId=" & strArray2(3) _
                                      & "         GROUP BY tblRead.TagId UNION SELECT TagId FROM tblTagDef" _
-                                     & " WHERE TagType=4) AS tblTemp " _
+                                     & " WHERE TagType=" & conTagTypeFile & ") AS tblTemp " _
                                      & "INNER JOIN tblTagDef ON tblTemp.TagId = tblTagDef.TagId" _
                                      & " WHERE tblTagDef.IsEnableTree=true" _
                                      & " AND tblTagDef.IsVisibleTree=true" _
@@ -352,8 +352,8 @@ Partial Public Class Form1
                                 'ノードにタグの情報をセットする
                                 nodeNow = .Add(dr("Name").ToString)
                                 'アイコン設定
-                                nodeNow.ImageIndex = 0
-                                nodeNow.SelectedImageIndex = 1
+                                nodeNow.ImageIndex = conImageIndexFolderClosed
+                                nodeNow.SelectedImageIndex = conImageIndexFolderOpened
 
                                 '通常は、分類以下にタグ要素
                                 nodeNow.Tag = Join(New String() {Join(New String() {"k", "0", dr("TagType").ToString, _
@@ -411,8 +411,8 @@ Partial Public Class Form1
                                     If strTextParentYear <> strTextYear Then
                                         nodeNow = .Add(strTextYear)
                                         'アイコン設定
-                                        nodeNow.ImageIndex = 2
-                                        nodeNow.SelectedImageIndex = 3
+                                        nodeNow.ImageIndex = conImageIndexFile
+                                        nodeNow.SelectedImageIndex = conImageIndexFileSelected
 
                                         nodeNow.Tag = Join(New String() {Join(New String() {"v", "0", strArray2(2), strArray2(3), "-1", "0"}, " "), _
                                                            "[TagId]=" & strArray2(3) & " AND Left([Value], 4)='" & strTextYear.Replace("'", "''") & "'"}, "/")
@@ -426,8 +426,8 @@ Partial Public Class Form1
                                     If Not strTextParentMonth = strTextMonth And dr("Value").ToString.Length > 7 Then
                                         nodeTemp = nodeNow.Nodes.Add(strTextMonth)
                                         'アイコン設定
-                                        nodeTemp.ImageIndex = 2
-                                        nodeTemp.SelectedImageIndex = 3
+                                        nodeTemp.ImageIndex = conImageIndexFile
+                                        nodeTemp.SelectedImageIndex = conImageIndexFileSelected
 
                                         nodeTemp.Tag = Join(New String() {Join(New String() {"v", "0", strArray2(2), strArray2(3), "-1", "0"}, " "), _
                                                             "[TagId]=" & strArray2(3) & " AND Left([Value], 7)='" & strTextMonth.Replace("'", "''") & "'"}, "/")
@@ -442,8 +442,8 @@ Partial Public Class Form1
                                 If CInt(strArray2(5)) = -1 AndAlso StrComp(dr("Furigana").ToString, strTextParentFure, CompareMethod.Text) <> 0 Then
                                     nodeNow = .Add(dr("Furigana").ToString)
                                     'アイコン設定
-                                    nodeNow.ImageIndex = 2
-                                    nodeNow.SelectedImageIndex = 3
+                                    nodeNow.ImageIndex = conImageIndexFile
+                                    nodeNow.SelectedImageIndex = conImageIndexFileSelected
 
                                     nodeNow.Tag = Join(New String() {Join(New String() {"v", "0", strArray2(2), strArray2(3), "0", "-1"}, " "), _
                                                        "[TagId]=" & strArray2(3) & " AND Furigana='" & dr("Furigana").ToString.Replace("'", "''") & "'"}, "/")
@@ -456,8 +456,8 @@ Partial Public Class Form1
                                 ' reading), or under the expanded node when none was.
                                 nodeChild = nodeParent.Nodes.Add(dr("Value").ToString)
                                 'アイコン設定
-                                nodeChild.ImageIndex = 2
-                                nodeChild.SelectedImageIndex = 3
+                                nodeChild.ImageIndex = conImageIndexFile
+                                nodeChild.SelectedImageIndex = conImageIndexFileSelected
 
                                 nodeChild.Tag = Join(New String() {Join(New String() {"v", "0", strArray2(2), strArray2(3), strArray2(4), strArray2(5)}, " "), _
                                                      "[TagId]=" & strArray2(3) & " AND [Value]='" & dr("Value").ToString.Replace("'", "''") & "'"}, "/")
@@ -511,12 +511,12 @@ Partial Public Class Form1
                         While dr.Read
                             ' A TagType 1 row only adds a category node with a placeholder. Its
                             ' values load when that node is expanded.
-                            If dr("TagType") = 1 Then
+                            If dr("TagType") = conTagTypeBase Then
                                 If intNowTagId <> dr("TagId") Then
                                     nodeNow = e.Node.Nodes.Add(dr("Name").ToString)
                                     'アイコン設定
-                                    nodeNow.ImageIndex = 0
-                                    nodeNow.SelectedImageIndex = 1
+                                    nodeNow.ImageIndex = conImageIndexFolderClosed
+                                    nodeNow.SelectedImageIndex = conImageIndexFolderOpened
 
                                     nodeNow.Tag = Join(New String() {Join(New String() {"k", "0", dr("TagType").ToString, _
                                                        dr("TagId").ToString, CInt(dr("IsDate")).ToString, _
@@ -532,8 +532,8 @@ Partial Public Class Form1
                                 If intNowTagId <> dr("TagId") Then
                                     nodeNow = e.Node.Nodes.Add(dr("Name").ToString)
                                     'アイコン設定
-                                    nodeNow.ImageIndex = 0
-                                    nodeNow.SelectedImageIndex = 1
+                                    nodeNow.ImageIndex = conImageIndexFolderClosed
+                                    nodeNow.SelectedImageIndex = conImageIndexFolderOpened
 
                                     nodeNow.Tag = Join(New String() {Join(New String() {"k", "0", dr("TagType").ToString, _
                                                        dr("TagId").ToString, CInt(dr("IsDate")).ToString, _
@@ -557,8 +557,8 @@ Partial Public Class Form1
                                     If strTextParentYear <> strTextYear Then
                                         nodeTemp = nodeNow.Nodes.Add(strTextYear)
                                         'アイコン設定
-                                        nodeTemp.ImageIndex = 2
-                                        nodeTemp.SelectedImageIndex = 3
+                                        nodeTemp.ImageIndex = conImageIndexFile
+                                        nodeTemp.SelectedImageIndex = conImageIndexFileSelected
 
                                         nodeTemp.Tag = Join(New String() {Join(New String() {"v", "0", dr("TagType").ToString, _
                                                             dr("TagId").ToString, "-1", "0"}, " "), _
@@ -573,8 +573,8 @@ Partial Public Class Form1
                                     If Not strTextParentMonth = strTextMonth And dr("Value").ToString.Length > 7 Then
                                         nodeChild = nodeTemp.Nodes.Add(strTextMonth)
                                         'アイコン設定
-                                        nodeChild.ImageIndex = 2
-                                        nodeChild.SelectedImageIndex = 3
+                                        nodeChild.ImageIndex = conImageIndexFile
+                                        nodeChild.SelectedImageIndex = conImageIndexFileSelected
 
                                         nodeChild.Tag = Join(New String() {Join(New String() {"v", "0", dr("TagType").ToString, _
                                                              dr("TagId").ToString, "-1", "0"}, " "), _
@@ -589,8 +589,8 @@ Partial Public Class Form1
                                 If CInt(dr("IsFuriganaNode")) = -1 AndAlso StrComp(dr("Furigana").ToString, strTextParentFure, CompareMethod.Text) <> 0 Then
                                     nodeTemp = nodeNow.Nodes.Add(dr("Furigana").ToString)
                                     'アイコン設定
-                                    nodeTemp.ImageIndex = 2
-                                    nodeTemp.SelectedImageIndex = 3
+                                    nodeTemp.ImageIndex = conImageIndexFile
+                                    nodeTemp.SelectedImageIndex = conImageIndexFileSelected
 
                                     nodeTemp.Tag = Join(New String() {Join(New String() {"v", "0", dr("TagType").ToString, _
                                                         dr("TagId").ToString, "0", "-1"}, " "), _
@@ -610,8 +610,8 @@ Partial Public Class Form1
 
                                     nodeValue = nodeParent.Nodes.Add(dr("Value").ToString)
                                     'アイコン設定
-                                    nodeValue.ImageIndex = 2
-                                    nodeValue.SelectedImageIndex = 3
+                                    nodeValue.ImageIndex = conImageIndexFile
+                                    nodeValue.SelectedImageIndex = conImageIndexFileSelected
 
                                     nodeValue.Tag = Join(New String() {Join(New String() {"v", "0", dr("TagType").ToString, _
                                                          dr("TagId").ToString, CInt(dr("IsDate")).ToString, _

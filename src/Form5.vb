@@ -87,15 +87,15 @@ Public Class Form5
                 With .TreeView1.Nodes
                     .Clear()
                     'ファイルパス型
-                    Sql = "SELECT TagId,Name,ImageKey FROM tblTagDef WHERE TagType=" & 1 & " ORDER BY Priority"
+                    Sql = "SELECT TagId,Name,ImageKey FROM tblTagDef WHERE TagType=" & conTagTypeBase & " ORDER BY Priority"
                     cmd.CommandText = Sql
                     dr = cmd.ExecuteReader
                     Do While dr.Read
                         ' A root node is one file-path definition (TagType 1). Its Tag holds the
                         ' TagId value itself, not a joined string.
                         pnod = .Add(dr("Name").ToString)
-                        pnod.ImageIndex = 0 '
-                        pnod.SelectedImageIndex = 1 '
+                        pnod.ImageIndex = conImageIndexFolderClosed
+                        pnod.SelectedImageIndex = conImageIndexFolderOpened
                         pnod.Tag = dr("TagId")
                         ' Only top-level rows (ParentId Is Null) are read here. ParentId is Null
                         ' for every row, so Priority alone decides the order.
@@ -107,8 +107,8 @@ Public Class Form5
                         dr2 = cmd2.ExecuteReader
                         Do While dr2.Read
                             cnod = pnod.Nodes.Add(dr2("Name").ToString)
-                            cnod.ImageIndex = 0 '
-                            cnod.SelectedImageIndex = 1 '
+                            cnod.ImageIndex = conImageIndexFolderClosed
+                            cnod.SelectedImageIndex = conImageIndexFolderOpened
                             ' Child Tag format is "SettingId SeqId Priority", joined with Join's
                             ' default space, e.g. "4 17 2". Add, delete and move read it back by
                             ' position.
@@ -134,22 +134,22 @@ Public Class Form5
                     ' TreeView2 gets a group node only when its query returns at least one row.
                     ' The group nodes have no Tag.
                     cmd.CommandText = "SELECT TagId,Name,ImageKey FROM tblTagDef " _
-                                    & "WHERE TagType=" & 2 & " ORDER BY Priority"
+                                    & "WHERE TagType=" & conTagTypeData & " ORDER BY Priority"
                     dr = cmd.ExecuteReader
                     Do While dr.Read
                         If blnFlg Then
-                            pnod = .Add("データタグ")
-                            pnod.ImageIndex = 0 '
-                            pnod.SelectedImageIndex = 1 '
+                            pnod = .Add(conTagTypeNameData)
+                            pnod.ImageIndex = conImageIndexFolderClosed
+                            pnod.SelectedImageIndex = conImageIndexFolderOpened
                             blnFlg = False
                             mblnTagExist = True
                         End If
                         cnod = pnod.Nodes.Add(dr("Name").ToString)
-                        cnod.ImageIndex = 0 '
-                        cnod.SelectedImageIndex = 1 '
+                        cnod.ImageIndex = conImageIndexFolderClosed
+                        cnod.SelectedImageIndex = conImageIndexFolderOpened
                         ' Tag format is "type TagId", e.g. "2 8". Type 2 marks a data tag, which
                         ' decides where it may be added.
-                        cnod.Tag = Join(New String() {(2).ToString, dr("TagId").ToString})
+                        cnod.Tag = Join(New String() {conTagTypeData.ToString, dr("TagId").ToString})
                     Loop
                     dr.Close()
                     If mblnTagExist Then
@@ -158,23 +158,23 @@ Public Class Form5
                     'キーワードタグ
                     blnFlg = True
                     cmd.CommandText = "SELECT TagId,Name,ImageKey FROM tblTagDef " _
-                                    & "WHERE TagType=" & 3 _
+                                    & "WHERE TagType=" & conTagTypeKeyword _
                                     & " ORDER BY Priority,Name,TagId"
                     dr = cmd.ExecuteReader
                     Do While dr.Read
                         If blnFlg Then
-                            pnod = .Add("キーワードタグ")
-                            pnod.ImageIndex = 0 '
-                            pnod.SelectedImageIndex = 1 '
+                            pnod = .Add(conTagTypeNameKeyword)
+                            pnod.ImageIndex = conImageIndexFolderClosed
+                            pnod.SelectedImageIndex = conImageIndexFolderOpened
                             blnFlg = False
                             mblnTagExist = True
                         End If
                         cnod = pnod.Nodes.Add(dr("Name").ToString)
-                        cnod.ImageIndex = 0 '
-                        cnod.SelectedImageIndex = 1 '
+                        cnod.ImageIndex = conImageIndexFolderClosed
+                        cnod.SelectedImageIndex = conImageIndexFolderOpened
                         ' Type 3 marks a keyword tag. These can only be added directly under a
                         ' definition root.
-                        cnod.Tag = Join(New String() {(3).ToString, dr("TagId").ToString})
+                        cnod.Tag = Join(New String() {conTagTypeKeyword.ToString, dr("TagId").ToString})
                     Loop
                     dr.Close()
                     If mblnTagExist Then
@@ -241,8 +241,8 @@ Public Class Form5
             dr = cmd.ExecuteReader
             Do While dr.Read
                 cnod = pnod.Nodes.Add(dr("Name").ToString)
-                cnod.ImageIndex = 0 '
-                cnod.SelectedImageIndex = 1 '
+                cnod.ImageIndex = conImageIndexFolderClosed
+                cnod.SelectedImageIndex = conImageIndexFolderOpened
                 cnod.Tag = Join(New String() {TagId.ToString, dr("SeqId").ToString, dr("Priority").ToString})
                 '子要素の有無をチェック
                 cmd2.CommandText = "SELECT COUNT(*) FROM tblFileReadDef WHERE ParentId=" & dr("SeqId").ToString
@@ -609,7 +609,7 @@ Public Class Form5
                         If IsRoot(.TreeView2.SelectedNode) Then
                             .Button3.Enabled = False
                         Else
-                            If CInt(Split(.TreeView2.SelectedNode.Tag.ToString, " ")(0)) = 2 Then
+                            If CInt(Split(.TreeView2.SelectedNode.Tag.ToString, " ")(0)) = conTagTypeData Then
                                 .Button3.Enabled = True
                             Else
                                 .Button3.Enabled = False
@@ -648,7 +648,7 @@ Public Class Form5
                     If IsRoot(.TreeView1.SelectedNode) Then
                         .Button3.Enabled = True
                     Else
-                        If CInt(Split(e.Node.Tag.ToString, " ")(0)) = 2 Then
+                        If CInt(Split(e.Node.Tag.ToString, " ")(0)) = conTagTypeData Then
                             .Button3.Enabled = True
                         Else
                             .Button3.Enabled = False

@@ -86,9 +86,9 @@ Public Class Form6
             With dt.Rows
                 ' The Id column carries ProcessWindowStyle values, which are what the WindowStyle
                 ' column stores and what SelectedValue returns.
-                .Add(System.Diagnostics.ProcessWindowStyle.Normal, "通常")
-                .Add(System.Diagnostics.ProcessWindowStyle.Minimized, "最小化")
-                .Add(System.Diagnostics.ProcessWindowStyle.Maximized, "最大化")
+                .Add(System.Diagnostics.ProcessWindowStyle.Normal, conWinStyleNameNormal)
+                .Add(System.Diagnostics.ProcessWindowStyle.Minimized, conWinStyleNameMinimized)
+                .Add(System.Diagnostics.ProcessWindowStyle.Maximized, conWinStyleNameMaximized)
             End With
             'コンボボックスに対するデータのバインド
             With Me.ComboBox2

@@ -114,7 +114,7 @@ Public Class ListViewVirtualItem
         Me.Text = strTitle
         ' Image index 2 marks an existing file and 4 a missing one. Both must exist in the list
         ' view's image list.
-        Me.ImageIndex = IIf(blnIsExist, 2, 4)
+        Me.ImageIndex = IIf(blnIsExist, conImageIndexFile, conImageIndexUnknown)
         ' Join uses a space as separator, so id 42, tag id 7 and run count 3 give "42 7 0 3".
         Me.Tag = Join(New String() {intId.ToString, _
                                     intTagId.ToString, _
