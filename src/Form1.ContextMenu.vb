@@ -536,16 +536,16 @@ Partial Public Class Form1
                 Dim intId As Integer
                 Dim intTagId As Integer
 
-                Dim _split As String()
+                Dim strArray As String()
                 Dim intRate As Integer
 
                 For i = 0 To .Items.Count - 1
                     If .Items(i).Selected Then
 
-                        _split = Split(.Items(i).Tag.ToString, " ")
-                        intId = CInt(_split(0))
-                        intTagId = CInt(_split(1))
-                        intRate = CInt(_split(2))
+                        strArray = Split(.Items(i).Tag.ToString, " ")
+                        intId = CInt(strArray(0))
+                        intTagId = CInt(strArray(1))
+                        intRate = CInt(strArray(2))
 
                         ' 実行回数リセット
                         cmd.CommandText = "UPDATE tblMainData SET RunCount=0, DateAccess=Null WHERE Id=" & intId

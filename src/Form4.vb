@@ -13,7 +13,7 @@ Public Class Form4
     Private mtx As OleDbTransaction = cn.BeginTransaction
     Private mblnCommitFlg As Boolean
     ''' <summary>DistinctionString of the tag being edited, which Form7 edits.</summary>
-    Public Property DestinctionString() As String
+    Public Property DistinctionString() As String
         Get
             Return Me.TextBox3.Text
         End Get

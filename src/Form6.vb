@@ -203,7 +203,7 @@ Public Class Form6
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim cms As New OleDbCommand("", cn, mtx)
         Dim ico As Icon = Nothing
-        Dim dblNewId As Integer, dblNewPriority As Integer
+        Dim intNewId As Integer, intNewPriority As Integer
         Dim node As TreeNode = Nothing
         Try
             Dim strName As String
@@ -234,9 +234,9 @@ Public Class Form6
                     ' the new id is one above the largest, e.g. ids 1, 3, 7 give 8. A deleted
                     ' highest id is handed out again.
                     If IsDBNull(cms.ExecuteScalar()) Then
-                        dblNewId = 1
+                        intNewId = 1
                     Else
-                        dblNewId = CInt(cms.ExecuteScalar()) + 1
+                        intNewId = CInt(cms.ExecuteScalar()) + 1
                     End If
 
                     '新しい優先度を決定
@@ -244,26 +244,26 @@ Public Class Form6
                     ' The new application gets the highest priority number, so it is listed last,
                     ' matching the ORDER BY Priority load.
                     If IsDBNull(cms.ExecuteScalar()) Then
-                        dblNewPriority = 1
+                        intNewPriority = 1
                     Else
-                        dblNewPriority = CInt(cms.ExecuteScalar()) + 1
+                        intNewPriority = CInt(cms.ExecuteScalar()) + 1
                     End If
 
                     'イメージリストにアイコンの追加
-                    If .ImageList1.Images.ContainsKey(dblNewId.ToString()) Then
-                        .ImageList1.Images.RemoveByKey(dblNewId.ToString())
+                    If .ImageList1.Images.ContainsKey(intNewId.ToString()) Then
+                        .ImageList1.Images.RemoveByKey(intNewId.ToString())
                     End If
-                    .ImageList1.Images.Add(dblNewId.ToString(), ico)
+                    .ImageList1.Images.Add(intNewId.ToString(), ico)
 
                     'ノードの追加
                     node = .TreeView1.Nodes.Add(strName)
-                    node.ImageKey = dblNewId.ToString()
-                    node.SelectedImageKey = dblNewId.ToString()
-                    node.Tag = dblNewId.ToString()
+                    node.ImageKey = intNewId.ToString()
+                    node.SelectedImageKey = intNewId.ToString()
+                    node.Tag = intNewId.ToString()
 
                     '外部アプリケーション定義へのインサート
                     cms.CommandText = "INSERT INTO tblExternalApplicationDef VALUES(" & _
-                        dblNewId.ToString() & _
+                        intNewId.ToString() & _
                         "," & _
                         "?" & _
                         "," & _
@@ -279,7 +279,7 @@ Public Class Form6
                         "," & _
                         "?" & _
                         "," & _
-                        dblNewPriority.ToString() & _
+                        intNewPriority.ToString() & _
                         ")"
                     ' OleDb binds ? placeholders by position and ignores these names, so the order
                     ' must stay Name, Path, WorkingDirectory. The VALUES list is also positional

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Dialog that edits the tag delimiter list, a comma-separated list of single bracket characters.
-''' It loads the list from Form4.Form4Instance.DestinctionString and writes it back only on OK.
+''' It loads the list from Form4.Form4Instance.DistinctionString and writes it back only on OK.
 ''' </summary>
 Public Class Form7
 
@@ -22,52 +22,52 @@ Public Class Form7
     ''' </summary>
     Private Sub InitializeForm()
         With Me
-            .TextBox1.Text = Form4.Form4Instance.DestinctionString
+            .TextBox1.Text = Form4.Form4Instance.DistinctionString
 
             ' An empty stored string splits into one empty token, which matches nothing and leaves
             ' every box clear.
-            Dim DestinctionList As String() = Split(.TextBox1.Text, ",")
+            Dim DistinctionList As String() = Split(.TextBox1.Text, ",")
 
             ' Matching is exact and binary, so half-width and full-width brackets stay distinct,
             ' and a token with surrounding spaces matches nothing. Either bracket of a pair alone
             ' ticks its box. Unknown tokens are ignored and disappear when the text is rebuilt.
-            For Each Odstr As String In DestinctionList
+            For Each strToken As String In DistinctionList
 
-                If StrComp(Odstr, "(", CompareMethod.Binary) = 0 Then .CheckBox1.Checked = True
-                If StrComp(Odstr, ")", CompareMethod.Binary) = 0 Then .CheckBox1.Checked = True
+                If StrComp(strToken, "(", CompareMethod.Binary) = 0 Then .CheckBox1.Checked = True
+                If StrComp(strToken, ")", CompareMethod.Binary) = 0 Then .CheckBox1.Checked = True
 
-                If StrComp(Odstr, "{", CompareMethod.Binary) = 0 Then .CheckBox2.Checked = True
-                If StrComp(Odstr, "}", CompareMethod.Binary) = 0 Then .CheckBox2.Checked = True
+                If StrComp(strToken, "{", CompareMethod.Binary) = 0 Then .CheckBox2.Checked = True
+                If StrComp(strToken, "}", CompareMethod.Binary) = 0 Then .CheckBox2.Checked = True
 
-                If StrComp(Odstr, "[", CompareMethod.Binary) = 0 Then .CheckBox3.Checked = True
-                If StrComp(Odstr, "]", CompareMethod.Binary) = 0 Then .CheckBox3.Checked = True
+                If StrComp(strToken, "[", CompareMethod.Binary) = 0 Then .CheckBox3.Checked = True
+                If StrComp(strToken, "]", CompareMethod.Binary) = 0 Then .CheckBox3.Checked = True
 
-                If StrComp(Odstr, "（", CompareMethod.Binary) = 0 Then .CheckBox4.Checked = True
-                If StrComp(Odstr, "）", CompareMethod.Binary) = 0 Then .CheckBox4.Checked = True
+                If StrComp(strToken, "（", CompareMethod.Binary) = 0 Then .CheckBox4.Checked = True
+                If StrComp(strToken, "）", CompareMethod.Binary) = 0 Then .CheckBox4.Checked = True
 
-                If StrComp(Odstr, "｛", CompareMethod.Binary) = 0 Then .CheckBox5.Checked = True
-                If StrComp(Odstr, "｝", CompareMethod.Binary) = 0 Then .CheckBox5.Checked = True
+                If StrComp(strToken, "｛", CompareMethod.Binary) = 0 Then .CheckBox5.Checked = True
+                If StrComp(strToken, "｝", CompareMethod.Binary) = 0 Then .CheckBox5.Checked = True
 
-                If StrComp(Odstr, "［", CompareMethod.Binary) = 0 Then .CheckBox6.Checked = True
-                If StrComp(Odstr, "］", CompareMethod.Binary) = 0 Then .CheckBox6.Checked = True
+                If StrComp(strToken, "［", CompareMethod.Binary) = 0 Then .CheckBox6.Checked = True
+                If StrComp(strToken, "］", CompareMethod.Binary) = 0 Then .CheckBox6.Checked = True
 
-                If StrComp(Odstr, "【", CompareMethod.Binary) = 0 Then .CheckBox7.Checked = True
-                If StrComp(Odstr, "】", CompareMethod.Binary) = 0 Then .CheckBox7.Checked = True
+                If StrComp(strToken, "【", CompareMethod.Binary) = 0 Then .CheckBox7.Checked = True
+                If StrComp(strToken, "】", CompareMethod.Binary) = 0 Then .CheckBox7.Checked = True
 
-                If StrComp(Odstr, "〔", CompareMethod.Binary) = 0 Then .CheckBox8.Checked = True
-                If StrComp(Odstr, "〕", CompareMethod.Binary) = 0 Then .CheckBox8.Checked = True
+                If StrComp(strToken, "〔", CompareMethod.Binary) = 0 Then .CheckBox8.Checked = True
+                If StrComp(strToken, "〕", CompareMethod.Binary) = 0 Then .CheckBox8.Checked = True
 
-                If StrComp(Odstr, "〈", CompareMethod.Binary) = 0 Then .CheckBox9.Checked = True
-                If StrComp(Odstr, "〉", CompareMethod.Binary) = 0 Then .CheckBox9.Checked = True
+                If StrComp(strToken, "〈", CompareMethod.Binary) = 0 Then .CheckBox9.Checked = True
+                If StrComp(strToken, "〉", CompareMethod.Binary) = 0 Then .CheckBox9.Checked = True
 
-                If StrComp(Odstr, "《", CompareMethod.Binary) = 0 Then .CheckBox10.Checked = True
-                If StrComp(Odstr, "》", CompareMethod.Binary) = 0 Then .CheckBox10.Checked = True
+                If StrComp(strToken, "《", CompareMethod.Binary) = 0 Then .CheckBox10.Checked = True
+                If StrComp(strToken, "》", CompareMethod.Binary) = 0 Then .CheckBox10.Checked = True
 
-                If StrComp(Odstr, "「", CompareMethod.Binary) = 0 Then .CheckBox11.Checked = True
-                If StrComp(Odstr, "」", CompareMethod.Binary) = 0 Then .CheckBox11.Checked = True
+                If StrComp(strToken, "「", CompareMethod.Binary) = 0 Then .CheckBox11.Checked = True
+                If StrComp(strToken, "」", CompareMethod.Binary) = 0 Then .CheckBox11.Checked = True
 
-                If StrComp(Odstr, "『", CompareMethod.Binary) = 0 Then .CheckBox12.Checked = True
-                If StrComp(Odstr, "』", CompareMethod.Binary) = 0 Then .CheckBox12.Checked = True
+                If StrComp(strToken, "『", CompareMethod.Binary) = 0 Then .CheckBox12.Checked = True
+                If StrComp(strToken, "』", CompareMethod.Binary) = 0 Then .CheckBox12.Checked = True
             Next
 
         End With
@@ -294,7 +294,7 @@ Public Class Form7
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Try
-            Form4.Form4Instance.DestinctionString = TextBox1.Text
+            Form4.Form4Instance.DistinctionString = TextBox1.Text
             Me.Close()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

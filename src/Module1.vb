@@ -204,9 +204,9 @@ Module Module1
         Dim rs As OleDb.OleDbDataReader
         Dim rs2 As OleDb.OleDbDataReader
 
-        Dim dneFile As System.IO.FileInfo
+        Dim objFile As System.IO.FileInfo
 
-        Dim strName, strFolder, strExt As String
+        Dim strName, strPath, strExt As String
         Dim lngSize As Long
         Dim datLastWrite, datNow As Date
 
@@ -216,7 +216,7 @@ Module Module1
         Dim blnFind As Boolean
 
         Dim intDataCount, intDefID As Integer
-        Dim wsColData() As String
+        Dim strColumns() As String
         Dim reg As Regex
         Dim rcdDataReadDef As DataReadDef
 
@@ -231,7 +231,7 @@ Module Module1
         Dim strTempName As String
         Dim strTempFolder As String
         Dim strKeywordSearchString As String
-        Dim strScreenName As String
+        Dim strFurigana As String
         Dim strMainTitle As String
 
         Dim tblDataReadDef() As DataReadDef = Nothing
@@ -240,7 +240,7 @@ Module Module1
         Dim objExcel As Object = Nothing
 
         ' Slots 0 to 199 map to Column1 to Column200 of tblMainData.
-        ReDim wsColData(199)
+        ReDim strColumns(199)
 
         datNow = Date.Now
 
@@ -278,10 +278,10 @@ Module Module1
         rs.Close()
 
         For i = 0 To strFileData.Count - 1
-            strFolder = strFileData(i).ToString
-            If strFolder <> "" Then
+            strPath = strFileData(i).ToString
+            If strPath <> "" Then
                 cm.CommandText = "SELECT Id FROM tblMainData " & _
-                                "WHERE Path='" & strFolder.Replace("'", "''") & "'"
+                                "WHERE Path='" & strPath.Replace("'", "''") & "'"
                 rs = cm.ExecuteReader()
 
                 If rs.Read Then
@@ -300,14 +300,14 @@ Module Module1
                 blnFind = False
                 intTagID = 0
 
-                strMainTitle = System.IO.Path.GetFileNameWithoutExtension(strFolder)
+                strMainTitle = System.IO.Path.GetFileNameWithoutExtension(strPath)
 
-                dneFile = New System.IO.FileInfo(strFolder)
+                objFile = New System.IO.FileInfo(strPath)
 
-                strName = dneFile.Name
-                strExt = dneFile.Extension.Replace(".", "")
-                lngSize = dneFile.Length
-                datLastWrite = dneFile.LastWriteTime
+                strName = objFile.Name
+                strExt = objFile.Extension.Replace(".", "")
+                lngSize = objFile.Length
+                datLastWrite = objFile.LastWriteTime
                 ' The first rule in priority order wins. Within a rule the search tries each
                 ' filter word inside each mark pair; with "[,]" and the word "Foo" the search text
                 ' is "[Foo]".
@@ -394,7 +394,7 @@ Module Module1
                                 intID.ToString & "," & _
                                 Sq(strMainTitle) & "," & _
                                 Sq(strName) & "," & _
-                                Sq(strFolder) & "," & _
+                                Sq(strPath) & "," & _
                                 Sq(strExt) & "," & _
                                 lngSize & "," & _
                                 "#" & datLastWrite.ToString("yyyy/MM/dd HH:mm:ss") & "#" & "," & _
@@ -653,14 +653,14 @@ Module Module1
             Next i
             ' Column values are rebuilt from scratch for every file.
             For i = 0 To 199
-                wsColData(i) = ""
+                strColumns(i) = ""
             Next i
 
             ' strTitle is passed ByRef and comes back with the bracketed parts removed. If nothing
             ' remains outside the brackets, it keeps its previous value. intSeqID also advances
             ' for every value produced.
             GetParseDataTag2(True, strTitle, intSeqID, 0, rcdDataReadDef, intDataReadDefCount, _
-                            tblDataReadDef, intDataCount, tblDataTagData, wsColData)
+                            tblDataReadDef, intDataCount, tblDataTagData, strColumns)
 
             For i = 0 To intDataCount - 1
                 strValues(0) = intDataID.ToString
@@ -723,10 +723,10 @@ Module Module1
                             ' Several values for one display column are joined with a full-width
                             ' "／".
                             If tblKeywordReadDef(i).ColumnId > 0 Then
-                                If wsColData(tblKeywordReadDef(i).ColumnId - 1) = "" Then
-                                    wsColData(tblKeywordReadDef(i).ColumnId - 1) = Trim(tblBaseDef(intKeywordID))
+                                If strColumns(tblKeywordReadDef(i).ColumnId - 1) = "" Then
+                                    strColumns(tblKeywordReadDef(i).ColumnId - 1) = Trim(tblBaseDef(intKeywordID))
                                 Else
-                                    wsColData(tblKeywordReadDef(i).ColumnId - 1) = wsColData(tblKeywordReadDef(i).ColumnId - 1) & "／" & Trim(tblBaseDef(intKeywordID))
+                                    strColumns(tblKeywordReadDef(i).ColumnId - 1) = strColumns(tblKeywordReadDef(i).ColumnId - 1) & "／" & Trim(tblBaseDef(intKeywordID))
                                 End If
                             End If
                         End If
@@ -769,10 +769,10 @@ Module Module1
                         cm2.ExecuteNonQuery()
                         intSeqID += 1
                         If tblKeywordReadDef(i).ColumnId > 0 Then
-                            If wsColData(tblKeywordReadDef(i).ColumnId - 1) = "" Then
-                                wsColData(tblKeywordReadDef(i).ColumnId - 1) = tblKeywordReadDef(i).Value
+                            If strColumns(tblKeywordReadDef(i).ColumnId - 1) = "" Then
+                                strColumns(tblKeywordReadDef(i).ColumnId - 1) = tblKeywordReadDef(i).Value
                             Else
-                                wsColData(tblKeywordReadDef(i).ColumnId - 1) = wsColData(tblKeywordReadDef(i).ColumnId - 1) & "／" & tblKeywordReadDef(i).Value
+                                strColumns(tblKeywordReadDef(i).ColumnId - 1) = strColumns(tblKeywordReadDef(i).ColumnId - 1) & "／" & tblKeywordReadDef(i).Value
                             End If
                         End If
                     End If
@@ -817,7 +817,7 @@ Module Module1
                 "UPDATE tblMainData " & _
                 "SET Title=" & Sq(Trim(strTitle))
             For i = 1 To 100
-                strDataSearchString = strDataSearchString & ", Column" & i & "=" & Sq(wsColData(i - 1))
+                strDataSearchString = strDataSearchString & ", Column" & i & "=" & Sq(strColumns(i - 1))
             Next i
             strDataSearchString = strDataSearchString & " WHERE Id=" & intDataID
             cm2.CommandText = strDataSearchString
@@ -828,7 +828,7 @@ Module Module1
                 "SET ProcessingSign=True"
 
             For i = 101 To 200
-                strDataSearchString = strDataSearchString & ", Column" & i & "=" & Sq(wsColData(i - 1))
+                strDataSearchString = strDataSearchString & ", Column" & i & "=" & Sq(strColumns(i - 1))
             Next i
             strDataSearchString = strDataSearchString & " WHERE Id=" & intDataID
             cm2.CommandText = strDataSearchString
@@ -852,36 +852,36 @@ Module Module1
                 ' katakana becomes wide; kana and the Excel reading then go through
                 ' StrConvDakuToSei.
                 If rs("Value").ToString = "" Then
-                    strScreenName = ""
+                    strFurigana = ""
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "0" And rs("Value").ToString.Substring(0, 1) <= "9" Then
-                    strScreenName = rs("Value").ToString.Substring(0, 1)
+                    strFurigana = rs("Value").ToString.Substring(0, 1)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "０" And rs("Value").ToString.Substring(0, 1) <= "９" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Narrow)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Narrow)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "a" And rs("Value").ToString.Substring(0, 1) <= "z" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Uppercase)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Uppercase)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "A" And rs("Value").ToString.Substring(0, 1) <= "Z" Then
-                    strScreenName = rs("Value").ToString.Substring(0, 1)
+                    strFurigana = rs("Value").ToString.Substring(0, 1)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "ａ" And rs("Value").ToString.Substring(0, 1) <= "ｚ" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Uppercase Or VbStrConv.Narrow)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Uppercase Or VbStrConv.Narrow)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "Ａ" And rs("Value").ToString.Substring(0, 1) <= "Ｚ" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Narrow)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Narrow)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "あ" And rs("Value").ToString.Substring(0, 1) <= "ん" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Katakana)
-                    strScreenName = StrConvDakuToSei(strScreenName)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Katakana)
+                    strFurigana = StrConvDakuToSei(strFurigana)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "ア" And rs("Value").ToString.Substring(0, 1) <= "ン" Then
-                    strScreenName = rs("Value").ToString.Substring(0, 1)
-                    strScreenName = StrConvDakuToSei(strScreenName)
+                    strFurigana = rs("Value").ToString.Substring(0, 1)
+                    strFurigana = StrConvDakuToSei(strFurigana)
                 ElseIf rs("Value").ToString.Substring(0, 1) >= "ｱ" And rs("Value").ToString.Substring(0, 1) <= "ﾝ" Then
-                    strScreenName = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Wide)
-                    strScreenName = StrConvDakuToSei(strScreenName)
+                    strFurigana = StrConv(rs("Value").ToString.Substring(0, 1), VbStrConv.Wide)
+                    strFurigana = StrConvDakuToSei(strFurigana)
                 Else
                     ' For any other first character, such as kanji, the initial is the first
                     ' character of the reading that Excel's GetPhonetic returns.
-                    strScreenName = Left(CStr(objExcel.GetPhonetic(rs("Value").ToString)), 1)
-                    strScreenName = StrConvDakuToSei(strScreenName)
+                    strFurigana = Left(CStr(objExcel.GetPhonetic(rs("Value").ToString)), 1)
+                    strFurigana = StrConvDakuToSei(strFurigana)
                 End If
                 ' Clearing the flag means each value gets its initial only once.
-                cm2.CommandText = "UPDATE tblTagData SET Furigana='" & strScreenName.Replace("'", "''") & "', IsFurigana=False WHERE SeqId=" & rs("SeqId").ToString
+                cm2.CommandText = "UPDATE tblTagData SET Furigana='" & strFurigana.Replace("'", "''") & "', IsFurigana=False WHERE SeqId=" & rs("SeqId").ToString
                 cm2.ExecuteNonQuery()
             Loop
             rs.Close()
@@ -920,8 +920,8 @@ Module Module1
                                 ByVal precDataReadDef As DataReadDef, ByVal pintDataReadDefCount As Integer, ByRef ptblDataReadDef() As DataReadDef, _
                                 ByRef pintDataCount As Integer, ByRef ptblDataTagData() As DataTagData, ByRef pstrColumns() As String)
 
-        Dim T_DR As DataReadDef
-        Dim strData, strParent, strValue, strDistinctions(), strArrayFilter() As String
+        Dim rcdChildReadDef As DataReadDef
+        Dim strData, strChar, strValue, strDistinctions(), strArrayFilter() As String
         Dim parentStartPos, parentEndPos As Integer
         Dim i, j, k, p As Integer
         Dim blnValid, blnHit As Boolean
@@ -929,7 +929,7 @@ Module Module1
 
         strData = ""
         strValue = ""
-        strParent = ""
+        strChar = ""
         parentEndPos = 0
         blnValid = False
         ReDim strDistinctions(-1)
@@ -943,10 +943,10 @@ Module Module1
         ' enclosed characters are not scanned again.
         For parentStartPos = 1 To Len(pstrValue)
             If intEnd < parentStartPos Then
-                strParent = Mid(pstrValue, parentStartPos, 1)
+                strChar = Mid(pstrValue, parentStartPos, 1)
                 ' A delimiter closes the current value and clears the used marks on this node's
                 ' child rules, so each segment can match them again.
-                If InStr(1, precDataReadDef.Delimiter, strParent) > 0 Then
+                If InStr(1, precDataReadDef.Delimiter, strChar) > 0 Then
                     If Trim(strData) <> "" And (Not pblnFirst) Then
                         ReDim Preserve ptblDataTagData(pintDataCount)
                         ptblDataTagData(pintDataCount).SeqId = pintDataSeqId
@@ -985,7 +985,7 @@ Module Module1
                                 ' Only even indexes are opening marks. The closing mark at k + 1
                                 ' must exist.
                                 For j = LBound(strDistinctions) To UBound(strDistinctions) Step 2
-                                    If StrComp(strParent, strDistinctions(j)) = 0 Then
+                                    If StrComp(strChar, strDistinctions(j)) = 0 Then
                                         k = j
                                         blnValid = True
                                         Exit For
@@ -1045,13 +1045,13 @@ Module Module1
                                 End If
                                 ' The child call uses the matched rule's SeqId as ParentId so that
                                 ' its own children are found.
-                                T_DR.ParentId = ptblDataReadDef(i).SeqId
-                                T_DR.TagId = ptblDataReadDef(i).TagId
-                                T_DR.Delimiter = ptblDataReadDef(i).Delimiter
-                                T_DR.IsDate = ptblDataReadDef(i).IsDate
-                                T_DR.IsFurigana = ptblDataReadDef(i).IsFurigana
-                                T_DR.ColumnId = ptblDataReadDef(i).ColumnId
-                                GetParseDataTag2(False, strValue, pintDataSeqId, p, T_DR, pintDataReadDefCount, _
+                                rcdChildReadDef.ParentId = ptblDataReadDef(i).SeqId
+                                rcdChildReadDef.TagId = ptblDataReadDef(i).TagId
+                                rcdChildReadDef.Delimiter = ptblDataReadDef(i).Delimiter
+                                rcdChildReadDef.IsDate = ptblDataReadDef(i).IsDate
+                                rcdChildReadDef.IsFurigana = ptblDataReadDef(i).IsFurigana
+                                rcdChildReadDef.ColumnId = ptblDataReadDef(i).ColumnId
+                                GetParseDataTag2(False, strValue, pintDataSeqId, p, rcdChildReadDef, pintDataReadDefCount, _
                                                  ptblDataReadDef, pintDataCount, ptblDataTagData, pstrColumns)
                                 ptblDataReadDef(i).ProcessingSign = True
                                 ' Characters up to and including the closing mark are skipped.
@@ -1062,7 +1062,7 @@ Module Module1
                     Next i
                     ' A character that no rule claims stays part of the current text.
                     If Not blnHit Then
-                        strData = strData & strParent
+                        strData = strData & strChar
                     End If
                 End If
             End If

@@ -127,7 +127,7 @@ Public Class DialogTests
                                 End Sub)
             f.Button6.PerformClick()
 
-            Assert.That(f.DestinctionString, [Is].EqualTo("[,],（,）"))
+            Assert.That(f.DistinctionString, [Is].EqualTo("[,],（,）"))
             Assert.That(f.Delimiter, [Is].EqualTo("、"))
             f.Button1.PerformClick()
         End Using
