@@ -629,9 +629,7 @@ Partial Public Class Form1
     Private Sub RefreshListView(ByVal strSQL As String, Optional ByVal strValue As String = Nothing)
 
         Dim intCount As Integer = 0
-        Dim intMod As Integer = 0
         Dim cnt As Integer = 0
-        Dim lvi As ListViewItem
 
         Dim cmd As OleDbCommand = cn.CreateCommand()
         Dim dr As OleDbDataReader = Nothing
@@ -712,7 +710,6 @@ Partial Public Class Form1
                         Me.ToolStripStatusLabel3.Text = "表示 : " & CStr(ListViewVirtualItemList.Count)
                         Me.ToolStripStatusLabel4.Text = "選択 : 0"
 
-                        lvi = Nothing
                         If Not dr Is Nothing Then dr.Close()
                         If Not cmd Is Nothing Then cmd.Dispose()
                     End Try

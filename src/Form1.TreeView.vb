@@ -258,7 +258,6 @@ Partial Public Class Form1
         Dim strTextParentMonth As String
         Dim strArray3(-1) As String
         Dim strArray4(-1) As String
-        Dim strParentTitle As String = ""               '親のタイトル名
 
         Dim strQuery As String                          '実行するSQL
         Dim strArray() As String                        '子ノードのタグを分割した配列
@@ -303,9 +302,6 @@ Partial Public Class Form1
                 'メイン分類以外の場合は、一階層上(親)の情報を取得する
                 '(実態はタグだけど)
                 boolMain = False
-
-                ' 'を''に変換
-                strParentTitle = e.Node.Parent.Text.Replace("'", "''")
 
                 ' 上位のタグ情報をキー情報として使う
                 strArray3 = Split(e.Node.Parent.Tag.ToString(), "/")

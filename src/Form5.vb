@@ -12,7 +12,6 @@ Public Class Form5
     Dim mblnCommitFlg As Boolean
     Dim mblnTagExist As Boolean
     Dim mblnDefExist As Boolean
-    Dim mstrImageKey As String
 
     ''' <summary>
     ''' The transaction is opened before any control exists. Every command in this form is enlisted
@@ -32,7 +31,6 @@ Public Class Form5
     Private Sub Form5_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             mblnCommitFlg = False
-            mstrImageKey = "standardYellow Folder"
             mblnInitializeFlag = True
             mblnInitializeFlag = False
             Me.InitializeTreeView()
@@ -78,8 +76,6 @@ Public Class Form5
         mblnDefExist = False
         mblnTagExist = False
         Dim blnFlg As Boolean
-        Dim x As Long = 0
-        Dim y As Long = 0
         Try
             With Me
                 .TreeView1.Tag = ""
@@ -478,7 +474,6 @@ Public Class Form5
         Dim cmd As New OleDbCommand("", cn, mtx)
         Try
             With Me.TreeView1
-                Dim p As Integer = .SelectedNode.Index
                 Dim prevP As Integer = .SelectedNode.PrevNode.Index
                 Dim arr() As String
                 Dim SettingId As Integer
@@ -506,8 +501,8 @@ Public Class Form5
                 ' Clone copies the child nodes, so the moved item keeps its subtree.
                 Dim nnod As TreeNode = .SelectedNode.Clone
                 nnod.Tag = Join(New String() {SettingId.ToString, SeqId.ToString, prevPriority.ToString})
-                ' Inserting the clone at prevP pushes the previous sibling to p and the original
-                ' to p+1. Removing the original then leaves the clone at p-1.
+                ' Inserting the clone at prevP pushes the previous sibling and the original down
+                ' by one. Removing the original then leaves the clone at prevP.
                 cur.Parent.Nodes.Insert(prevP, nnod)
                 cur.Remove()
                 .SelectedNode = nnod
@@ -531,7 +526,6 @@ Public Class Form5
         Dim cmd As New OleDbCommand("", cn, mtx)
         Try
             With Me.TreeView1
-                Dim p As Integer = .SelectedNode.Index
                 Dim nextP As Integer = .SelectedNode.NextNode.Index
                 Dim arr() As String
                 Dim SettingId As Integer

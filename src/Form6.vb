@@ -111,7 +111,6 @@ Public Class Form6
         Dim dr As OleDbDataReader
         Dim ico As Icon = Nothing
         Dim node As TreeNode = Nothing
-        Dim appliId As Integer = 0
         Try
             With Me
                 'いったんツリーをクリアする
@@ -123,7 +122,6 @@ Public Class Form6
 
                 Do While dr.Read()
 
-                    appliId = appliId + 1
                     '親ノードを新規作成
                     node = .TreeView1.Nodes.Add(dr("Name").ToString())
                     '親ノードのタグをアプリケーションIDにする
@@ -208,11 +206,8 @@ Public Class Form6
         Try
             Dim strName As String
             Dim strPath As String
-            Dim strDefaultWorkingDirectory As String
             Dim strWorkingDirectory As String
             With Me
-                strDefaultWorkingDirectory = GetFolderPath(SpecialFolder.Personal)
-
                 '外部アプリケーションの選択
                 .OpenFileDialog1.InitialDirectory = .TextBox2.Text
                 .OpenFileDialog1.Filter = "EXE Files (*.exe)|*.exe"
@@ -375,11 +370,9 @@ Public Class Form6
     ''' アプリケーションファイル選択ボタン押下時
     ''' </summary>
     Private Sub Button5_Click(sender As System.Object, e As System.EventArgs) Handles Button5.Click
-        Dim strPath As String
         Try
             With Me
                 '外部アプリケーションの選択
-                strPath = GetFolderPath(SpecialFolder.Personal)
                 .OpenFileDialog1.InitialDirectory = .TextBox2.Text
                 .OpenFileDialog1.Filter = "EXE Files (*.exe)|*.exe"
                 .OpenFileDialog1.RestoreDirectory = True

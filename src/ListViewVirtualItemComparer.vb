@@ -72,7 +72,7 @@ Public Class ListViewVirtualItemComparer
                     intReturnValue = String.Compare(x.Col4, y.Col4)
                 Case 4
                     ' Size is compared as a number, so 900 sorts before 1000.
-                    intReturnValue = Int64.Parse(x.Col5).CompareTo(Int64.Parse(y.Col5))
+                    intReturnValue = x.Col5.CompareTo(y.Col5)
                 Case 5
                     ' Dates compare as text. The order is chronological only if the strings are
                     ' written so that they sort that way.
@@ -82,7 +82,7 @@ Public Class ListViewVirtualItemComparer
                 Case 7
                     intReturnValue = String.Compare(x.Col8, y.Col8)
                 Case 8
-                    intReturnValue = CInt(Integer.Parse(x.Col9) - Integer.Parse(y.Col9))
+                    intReturnValue = x.Col9 - y.Col9
             End Select
 
             If Me._order = SortOrder.Descending Then
