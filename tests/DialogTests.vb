@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 25 to 30: the options, tag, read and program settings dialogs opened from Form1's menus,
-''' Help and Version.
+''' The options, tag, read and program settings dialogs opened from Form1's menus, Help and
+''' Version.
 ''' </summary>
 <TestFixture()>
 Public Class DialogTests

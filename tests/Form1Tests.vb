@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 3 to 24: Form1 started as the program starts it, on a copy of the template with the
+''' Form1 started as the program starts it, on a copy of the template with the
 ''' category 漫画, driven through its menus, buttons, dialogs and handlers.
 ''' </summary>
 <TestFixture()>

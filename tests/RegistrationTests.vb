@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 7: the registration rules of Module1.AddFileData on a copy of the template, as the
+''' The registration rules of Module1.AddFileData on a copy of the template, as the
 ''' worker calls it.
 ''' </summary>
 <TestFixture()>

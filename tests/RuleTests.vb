@@ -1,4 +1,4 @@
-''' <summary>The rules that the jobs rest on: the INI file that Form1 keeps, and the list's sort order.</summary>
+''' <summary>The INI file that Form1 keeps, and the list's sort order.</summary>
 <TestFixture()>
 Public Class RuleTests
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 3: start, a file that is not a database, close.</summary>
+''' <summary>Start, a file that is not a database, close.</summary>
 <TestFixture()>
 Public Class StartTests
 
