@@ -409,8 +409,8 @@ Partial Public Class Form1
                     ' clears the same two columns.
                     .SubItems(7).Text = dt.ToString("yyyy/MM/dd HH:mm:ss")
                     .SubItems(8).Text = mintRunCount.ToString
-                    ' Image 2 marks a run item; image 4 below marks an item whose file no longer
-                    ' exists.
+                    ' The file image marks a run item; the unknown image below marks an item whose
+                    ' file no longer exists.
                     .ImageIndex = conImageIndexFile
                 End With
 
